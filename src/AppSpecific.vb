@@ -46,6 +46,16 @@ Module AppSpecific
         VarChar = 15 ' Text or ComboBox
     End Enum
 
+    Public Enum DataTypeEnum
+        SysInt = 1
+        SysString = 2
+        SysDate = 3
+        SysSingle = 4
+        SysDouble = 5
+        SysCurrency = 6
+        SysBoolean = 7
+    End Enum
+
     Public Enum TableTypeEnum
         Primary = 1
         Lookup = 2

@@ -27,6 +27,7 @@ Public Class clsAppData
 			If Not IO.Directory.Exists(AppSpecific.GetAppDataPath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetAppDataPath)
 			If Not IO.Directory.Exists(AppSpecific.GetBackupPath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetBackupPath)
 			If Not IO.Directory.Exists(AppSpecific.GetLogFilePath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetLogFilePath)
+			If Not IO.File.Exists(AppSpecific.GetLicenseTextFileSpec) Then My.Computer.FileSystem.CopyFile(AppSpecific.MakeFileSpec(Application.StartupPath, AppSpecific.LicenseTextFileName), AppSpecific.GetLicenseTextFileSpec)
 			If Not IO.File.Exists(AppSpecific.GetInstallationFileSpec) Then
 				Randomize()
 				' This pads the number to nine digits. StrDup gives "00000000", so 4217 becomes

@@ -620,7 +620,7 @@ Public Class frmEdit
                 cb.QuotePrefix = "["
                 cb.QuoteSuffix = "]"
                 da.Fill(dt)
-                dr = If(FormMode = FormModeEnum.Add, dt.NewRow, dt(0))  'get new or existing record
+                dr = If(FormMode = FormModeEnum.Add, dt.NewRow, dt.Rows(0))  'get new or existing record
 
                 'put values into record
                 For i = 1 To FieldCount

@@ -2,6 +2,10 @@ Imports TrainDBPlus
 Imports System.Runtime.InteropServices
 
 Namespace Global.ADOX
+    <ComImport(), Guid("00000512-0000-0010-8000-00AA006D2EA4"), TypeIdentifier()> _
+    Public Interface _Collection
+    End Interface
+
     ''' <summary>
     ''' The GUID must match the ADOX type library's Tables interface; TypeIdentifier makes the two
     ''' types equivalent.
