@@ -27,7 +27,6 @@ Public Class clsAppData
 			If Not IO.Directory.Exists(AppSpecific.GetAppDataPath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetAppDataPath)
 			If Not IO.Directory.Exists(AppSpecific.GetBackupPath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetBackupPath)
 			If Not IO.Directory.Exists(AppSpecific.GetLogFilePath) Then My.Computer.FileSystem.CreateDirectory(AppSpecific.GetLogFilePath)
-			If Not IO.File.Exists(AppSpecific.GetLicenseTextFileSpec) Then My.Computer.FileSystem.CopyFile(AppSpecific.MakeFileSpec(Application.StartupPath, AppSpecific.LicenseTextFileName), AppSpecific.GetLicenseTextFileSpec)
 			If Not IO.File.Exists(AppSpecific.GetInstallationFileSpec) Then
 				Randomize()
 				' This pads the number to nine digits. StrDup gives "00000000", so 4217 becomes
@@ -143,6 +142,8 @@ Public Class clsAppData
 				MsgBox("Database not found - new database will be created.")
 				CreateDB()
 			End If
+			' The licence agreement ships beside the program; the licence screens read it from here.
+			If Not IO.File.Exists(AppSpecific.GetLicenseTextFileSpec) Then My.Computer.FileSystem.CopyFile(AppSpecific.MakeFileSpec(AppDomain.CurrentDomain.BaseDirectory, AppSpecific.LicenseTextFileName), AppSpecific.GetLicenseTextFileSpec)
 		Catch ex As Exception
 			' trn is Nothing on the creation path, and also when the failure came before
 			' BeginTransaction. This inner Try absorbs the error that follows in that case, so

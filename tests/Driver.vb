@@ -1,0 +1,103 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms on one UI thread, as the program does, and answers the modal windows
+''' they open from inside their message loops: each message box is recorded and answered (OK unless
+''' Buttons says otherwise), input boxes take Inputs, file dialogs take Files (Nothing cancels), and
+''' the program's own dialogs go to the handlers given with OnForm.
+''' </summary>
+Public Class Driver
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Buttons As New Queue(Of String)
+    Public ReadOnly Inputs As New Queue(Of String)
+    Public ReadOnly Files As New Queue(Of String)
+    Private ReadOnly Handlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly Seen As New HashSet(Of Form)
+
+    Private Shared ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
+    Private Shared UiThread As Thread
+
+    ''' <summary>
+    ''' The next form of type T to open is handed to Handler once.
+    ''' </summary>
+    Public Sub OnForm(Of T As Form)(Handler As Action(Of T))
+        Handlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) Handler(CType(f, T))))
+    End Sub
+
+    Public Sub Run(Action As Action)
+        Dim Failure As Exception = Nothing
+
+        If UiThread Is Nothing Then
+            UiThread = New Thread(Sub()
+                                      For Each Item As Action In Work.GetConsumingEnumerable()
+                                          Item()
+                                      Next
+                                  End Sub) With {.IsBackground = True}
+            UiThread.SetApartmentState(ApartmentState.STA)
+            UiThread.Start()
+        End If
+        Using Done As New ManualResetEventSlim
+            Work.Add(Sub()
+                         Dim Ticker As New Windows.Forms.Timer With {.Interval = 50}
+                         AddHandler Ticker.Tick, AddressOf Answer
+                         Ticker.Start()
+                         Try
+                             Action()
+                             Application.DoEvents()
+                         Catch ex As Exception
+                             Failure = ex
+                         End Try
+                         Ticker.Dispose()
+                         Done.Set()
+                     End Sub)
+            If Not Done.Wait(TimeSpan.FromSeconds(40)) Then Throw New TimeoutException("The UI did not finish; messages: " & String.Join(" | ", Messages))
+        End Using
+        If Failure IsNot Nothing Then Throw New Exception(Failure.ToString, Failure)
+    End Sub
+
+    Private Sub Answer(sender As Object, e As EventArgs)
+        Dim Newest As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
+
+        If Newest Is Nothing OrElse Seen.Contains(Newest) Then Exit Sub
+        Dim Handler As KeyValuePair(Of Type, Action(Of Form)) = Handlers.FirstOrDefault(Function(h) h.Key Is Newest.GetType)
+        If Handler.Key IsNot Nothing Then
+            Seen.Add(Newest)
+            Handlers.Remove(Handler)
+            Handler.Value.Invoke(Newest)
+        ElseIf Newest.GetType.Name = "MessageBoxForm" Then
+            Seen.Add(Newest)
+            Messages.Add(CStr(Newest.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)))
+            Click(Newest, If(Buttons.Count > 0, Buttons.Dequeue, "OK"))
+        ElseIf Newest.GetType.Name = "DialogForm" Then
+            Seen.Add(Newest)
+            Dim Dialog As Object = Newest.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)
+            Dim FileName As String = Files.Dequeue
+            If FileName Is Nothing Then
+                CType(Field(Dialog, "cancelButton"), Button).PerformClick()
+            Else
+                CType(Field(Dialog, "fileNameComboBox"), ComboBox).Text = FileName
+                CType(Field(Dialog, "openSaveButton"), Button).PerformClick()
+            End If
+        ElseIf Newest.GetType.Assembly IsNot GetType(frmMain).Assembly Then
+            ' Interaction.InputBox
+            Seen.Add(Newest)
+            Controls(Newest).OfType(Of TextBox).First.Text = If(Inputs.Count > 0, Inputs.Dequeue, "")
+            Click(Newest, "OK")
+        End If
+    End Sub
+
+    Private Shared Function Field(Owner As Object, Name As String) As Object
+        Return GetType(FileDialog).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)
+    End Function
+
+    Public Shared Function Controls(Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    Public Shared Sub Click(Parent As Control, Text As String)
+        Controls(Parent).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
+    End Sub
+End Class
