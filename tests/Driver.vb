@@ -58,35 +58,44 @@ Public Class Driver
         If Failure IsNot Nothing Then Throw New Exception(Failure.ToString, Failure)
     End Sub
 
+    ''' <summary>
+    ''' Each answer runs from the message loop after the tick, so that a window it opens is
+    ''' answered by later ticks.
+    ''' </summary>
     Private Sub Answer(sender As Object, e As EventArgs)
         Dim Newest As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
 
         If Newest Is Nothing OrElse Seen.Contains(Newest) Then Exit Sub
         Dim Handler As KeyValuePair(Of Type, Action(Of Form)) = Handlers.FirstOrDefault(Function(h) h.Key Is Newest.GetType)
         If Handler.Key IsNot Nothing Then
-            Seen.Add(Newest)
             Handlers.Remove(Handler)
-            Handler.Value.Invoke(Newest)
+            Newest.BeginInvoke(Handler.Value, Newest)
         ElseIf Newest.GetType.Name = "MessageBoxForm" Then
-            Seen.Add(Newest)
             Messages.Add(CStr(Newest.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)))
-            Click(Newest, If(Buttons.Count > 0, Buttons.Dequeue, "OK"))
+            Dim Choice As String = If(Buttons.Count > 0, Buttons.Dequeue, "OK")
+            Newest.BeginInvoke(Sub() Click(Newest, Choice))
         ElseIf Newest.GetType.Name = "DialogForm" Then
-            Seen.Add(Newest)
             Dim Dialog As Object = Newest.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)
             Dim FileName As String = Files.Dequeue
-            If FileName Is Nothing Then
-                CType(Field(Dialog, "cancelButton"), Button).PerformClick()
-            Else
-                CType(Field(Dialog, "fileNameComboBox"), ComboBox).Text = FileName
-                CType(Field(Dialog, "openSaveButton"), Button).PerformClick()
-            End If
+            Newest.BeginInvoke(Sub()
+                                   If FileName Is Nothing Then
+                                       CType(Field(Dialog, "cancelButton"), Button).PerformClick()
+                                   Else
+                                       CType(Field(Dialog, "fileNameComboBox"), ComboBox).Text = FileName
+                                       CType(Field(Dialog, "openSaveButton"), Button).PerformClick()
+                                   End If
+                               End Sub)
         ElseIf Newest.GetType.Assembly IsNot GetType(frmMain).Assembly Then
             ' Interaction.InputBox
-            Seen.Add(Newest)
-            Controls(Newest).OfType(Of TextBox).First.Text = If(Inputs.Count > 0, Inputs.Dequeue, "")
-            Click(Newest, "OK")
+            Dim Text As String = If(Inputs.Count > 0, Inputs.Dequeue, "")
+            Newest.BeginInvoke(Sub()
+                                   Controls(Newest).OfType(Of TextBox).First.Text = Text
+                                   Click(Newest, "OK")
+                               End Sub)
+        Else
+            Exit Sub
         End If
+        Seen.Add(Newest)
     End Sub
 
     Private Shared Function Field(Owner As Object, Name As String) As Object
@@ -101,3 +110,20 @@ Public Class Driver
         Controls(Parent).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
     End Sub
 End Class
+
+Public Module Ui
+    ''' <summary>
+    ''' Raises a control's protected On... method, as a key press or a column click does.
+    ''' </summary>
+    Public Sub Raise(Target As Control, Method As String, Args As EventArgs)
+        Target.GetType.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Args})
+    End Sub
+
+    Public Function Field(Of T As Control)(Form As frmEdit, Name As String) As T
+        Return CType(Form.pnlMain.Controls(Name), T)
+    End Function
+
+    Public Function Texts(List As ListView, Column As Integer) As String()
+        Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(Column).Text).ToArray
+    End Function
+End Module
