@@ -262,17 +262,21 @@ Namespace Global.System.Data.OleDb
         Return New Exception("The changes you requested to the table were not successful because they would create duplicate values in the index, primary key, or relationship. " &
                              "Change the data in the field or fields that contain duplicate data, remove the index, or redefine the index to permit duplicate entries and try again.", ex)
       ElseIf ex.Message.Contains("FOREIGN KEY constraint failed") And Delete.Success Then
-        Dim References As New DataTable
+        Dim References As New List(Of String())
         Using cmd As New SqliteCommand("SELECT m.name, f.""from"", f.""to"" FROM sqlite_master AS m, pragma_foreign_key_list(m.name) AS f " &
                                        "WHERE m.type = 'table' AND f.""table"" = ? COLLATE NOCASE", Connection.Sqlite)
           cmd.Parameters.Add(New SqliteParameter With {.Value = Delete.Groups(1).Value})
-          References.Load(cmd.ExecuteReader())
+          Using Reader As SqliteDataReader = cmd.ExecuteReader()
+            While Reader.Read
+              References.Add({Reader.GetString(0), Reader.GetString(1), Reader.GetString(2)})
+            End While
+          End Using
         End Using
-        For Each Reference As DataRow In References.Rows
-          Using cmd As New SqliteCommand("SELECT COUNT(*) FROM [" & CStr(Reference(0)) & "] WHERE [" & CStr(Reference(1)) & "] IN (SELECT [" & CStr(Reference(2)) & "] FROM " &
+        For Each Reference As String() In References
+          Using cmd As New SqliteCommand("SELECT COUNT(*) FROM [" & Reference(0) & "] WHERE [" & Reference(1) & "] IN (SELECT [" & Reference(2) & "] FROM " &
                                          Delete.Groups(1).Value & Delete.Groups(2).Value & ")", Connection.Sqlite)
             If CLng(cmd.ExecuteScalar()) > 0 Then
-              Return New Exception("The record cannot be deleted or changed because table '" & CStr(Reference(0)) & "' includes related records.", ex)
+              Return New Exception("The record cannot be deleted or changed because table '" & Reference(0) & "' includes related records.", ex)
             End If
           End Using
         Next

@@ -16,6 +16,7 @@ Public Class Driver
     Public ReadOnly Files As New Queue(Of String)
     Private ReadOnly Handlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly Seen As New HashSet(Of Form)
+    Private Failure As Exception
 
     Private Shared ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
     Private Shared UiThread As Thread
@@ -28,8 +29,7 @@ Public Class Driver
     End Sub
 
     Public Sub Run(Action As Action)
-        Dim Failure As Exception = Nothing
-
+        Failure = Nothing
         If UiThread Is Nothing Then
             UiThread = New Thread(Sub()
                                       For Each Item As Action In Work.GetConsumingEnumerable()
@@ -48,7 +48,7 @@ Public Class Driver
                              Action()
                              Application.DoEvents()
                          Catch ex As Exception
-                             Failure = ex
+                             If Failure Is Nothing Then Failure = ex
                          End Try
                          Ticker.Dispose()
                          Done.Set()
@@ -69,7 +69,15 @@ Public Class Driver
         Dim Handler As KeyValuePair(Of Type, Action(Of Form)) = Handlers.FirstOrDefault(Function(h) h.Key Is Newest.GetType)
         If Handler.Key IsNot Nothing Then
             Handlers.Remove(Handler)
-            Newest.BeginInvoke(Handler.Value, Newest)
+            ' A handler that fails closes its window, so that the test ends with the failure.
+            Newest.BeginInvoke(Sub()
+                                   Try
+                                       Handler.Value.Invoke(Newest)
+                                   Catch ex As Exception
+                                       If Failure Is Nothing Then Failure = ex
+                                       Newest.Close()
+                                   End Try
+                               End Sub)
         ElseIf Newest.GetType.Name = "MessageBoxForm" Then
             Messages.Add(CStr(Newest.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)))
             Dim Choice As String = If(Buttons.Count > 0, Buttons.Dequeue, "OK")

@@ -1,0 +1,91 @@
+<Collection("Program")>
+Public Class ListTests
+
+    Private Shared Function Names(List As ListBox) As String()
+        Return List.Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Opens List Maintenance, picks List there and hands its records window to Work.
+    ''' </summary>
+    Private Shared Sub InList(d As Driver, List As String, Work As Action(Of frmList))
+        d.OnForm(Of frmList)(Sub(f)
+                                 ControlHandling.SetComboListBox(f.lstMain, List)
+                                 f.cmdEditSelectedItem.PerformClick()
+                                 f.cmdExit.PerformClick()
+                             End Sub)
+        d.OnForm(Of frmList)(Sub(f)
+                                 Work(f)
+                                 f.cmdExit.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdListMaintenance.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub ListMaintenanceNamesEveryListForTheUser()
+        Dim d As Driver = Program.Start()
+        Dim Lists As String() = Nothing
+
+        d.OnForm(Of frmList)(Sub(f)
+                                 Lists = Names(f.lstMain)
+                                 f.cmdExit.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdListMaintenance.PerformClick())
+        Assert.Contains("Rolling Stock Type", Lists)
+        Assert.Contains("DCC Status", Lists)
+        Assert.Contains("User List 1", Lists)
+        Assert.Contains("Yard Location", Lists)
+    End Sub
+
+    <Fact>
+    Public Sub LookupEntriesAreAddedRenamedAndDeletedAndDuplicatesRefused()
+        Dim d As Driver = Program.Start()
+
+        InList(d, "Manufacturer", Sub(f)
+                                      d.OnForm(Of frmEdit)(Sub(e)
+                                                               Field(Of TextBox)(e, "txtManufacturerName").Text = "ATLAS"
+                                                               e.cmdSave.PerformClick()
+                                                               Field(Of TextBox)(e, "txtManufacturerName").Text = "Zephyr Models"
+                                                               e.cmdSave.PerformClick()
+                                                           End Sub)
+                                      f.cmdAddNewItem.PerformClick()
+                                      ControlHandling.SetComboListBox(f.lstMain, "Zephyr Models")
+                                      d.OnForm(Of frmEdit)(Sub(e)
+                                                               Field(Of TextBox)(e, "txtManufacturerName").Text = "Zephyr"
+                                                               e.cmdSave.PerformClick()
+                                                           End Sub)
+                                      f.cmdEditSelectedItem.PerformClick()
+                                      Assert.Contains("Zephyr", Names(f.lstMain))
+                                      d.OnForm(Of frmEdit)(Sub(e) e.cmdDelete.PerformClick())
+                                      f.cmdEditSelectedItem.PerformClick()
+                                      Assert.DoesNotContain("Zephyr", Names(f.lstMain))
+                                      Assert.Equal(21, f.lstMain.Items.Count)
+                                  End Sub)
+        Assert.Equal("You cannot save this record because its Manufacturer Name is already in use by another Manufacturer record.", d.Messages(0))
+        Assert.Equal(2, d.Messages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub AReportingMarkInUseIsNotDeleted()
+        Dim d As Driver = Program.Start()
+
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "CSX")
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Hopper")
+                                 e.cmdSave.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        InList(d, "Reporting Mark", Sub(f)
+                                        ControlHandling.SetComboListBox(f.lstMain, "CSX")
+                                        d.OnForm(Of frmEdit)(Sub(e)
+                                                                 e.cmdDelete.PerformClick()
+                                                                 e.cmdCancel.PerformClick()
+                                                             End Sub)
+                                        f.cmdEditSelectedItem.PerformClick()
+                                        Assert.Contains("CSX", Names(f.lstMain))
+                                    End Sub)
+        Assert.Equal("The record cannot be deleted or changed because table 'RollingStock' includes related records.", d.Messages.Last)
+        Assert.Equal(1, Query("SELECT * FROM RollingStock").Rows.Count)
+    End Sub
+
+End Class
