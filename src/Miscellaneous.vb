@@ -44,7 +44,9 @@ Public Module Miscellaneous
   ''' The extension without its dot, or an empty string when the name has none.
   ''' </summary>
   Public Function GetFileNameExtension(FileSpec As String) As String
-    Return IO.Path.GetExtension(FileSpec).TrimStart("."c)
+    Dim Dot As Integer = FileSpec.LastIndexOf(Period)
+
+    Return If(Dot > FileSpec.LastIndexOfAny({"\"c, "/"c}), FileSpec.Substring(Dot + 1), EmptyString)
   End Function
 
 End Module
