@@ -76,6 +76,14 @@ Public Module Program
         Return d
     End Function
 
+    ''' <summary>
+    ''' Closes the program and starts it again on the database it left.
+    ''' </summary>
+    Public Sub Restart(d As Driver)
+        CloseAll()
+        d.Run(Sub() Main.Show())
+    End Sub
+
     Public Sub CloseAll()
         Call New Driver().Run(Sub()
                                   For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
@@ -87,6 +95,13 @@ Public Module Program
     ''' <summary>
     ''' Reads the database file as it stands.
     ''' </summary>
+    Public Sub Execute(Sql As String)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DbFile), cmd As New Mono.Data.Sqlite.SqliteCommand(Sql, cn)
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     Public Function Query(Sql As String) As DataTable
         Dim dt As New DataTable
         Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DbFile), da As New Mono.Data.Sqlite.SqliteDataAdapter(Sql, cn)
