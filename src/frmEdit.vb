@@ -694,7 +694,8 @@ Public Class frmEdit
                             ' list.
                             SubCaller.NewSubItemKey = newIDValue
                         Case Else
-                            'no other cases to handle
+                            ' Every other table is added from its frmList, which selects the new row.
+                            Caller.NewItemKey = newIDValue
                     End Select
                 End If
 

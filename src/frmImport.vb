@@ -203,7 +203,7 @@ Public Class frmImport
 
 								' Handle Manufacturer Stock Number
 								Dim ManufacturerStockNumber As String = ""
-								If cboManufacturerStockNumber.SelectedIndex > 0 Then ManufacturerStockNumber = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboManufacturerStockNumber)), 50)
+								If cboManufacturerStockNumber.SelectedIndex > 0 Then ManufacturerStockNumber = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboManufacturerStockNumber)), 10)
 
 								' Handle Reporting Mark
 								Dim ReportingMarkKey As Integer = -1
@@ -216,7 +216,7 @@ Public Class frmImport
 
 								' Handle Road Number
 								Dim RoadNumber As String = ""
-								If cboRoadNumber.SelectedIndex > 0 Then RoadNumber = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboRoadNumber)), 50)
+								If cboRoadNumber.SelectedIndex > 0 Then RoadNumber = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboRoadNumber)), 10)
 
 								' Handle Rolling Stock Type
 								Dim RollingStockTypeKey As Integer = -1

@@ -48,7 +48,7 @@ Public Class ImportExportTests
                                                                                                Assert.Equal({"1", "Manufacturer", "Stock Number"}, {0, 1, 2}.Select(Function(c) f.lvwMain.Items(0).SubItems(c).Text))
                                                                                            End Sub)
         Assert.Contains("3 records successfully imported.", d.Messages)
-        Assert.Equal({"Atlas|1001|ATSF|1234|Box Car|HO|Weathered, with ""chalk"" marks", "Prairie Shops|2002|XYZ|55|Ore Car|N|", "Kato||ATSF|99|Hopper|Nn3|Kit"}, Cars)
+        Assert.Equal({"Atlas|1001|ATSF|1234567890|Box Car|HO|Weathered, with ""chalk"" marks", "Prairie Shops|2002|XYZ|55|Ore Car|N|", "Kato||ATSF|99|Hopper|Nn3|Kit"}, Cars)
         Assert.Equal(22, Query("SELECT * FROM Manufacturer").Rows.Count)
         Assert.Equal(39, Query("SELECT * FROM ReportingMark").Rows.Count)
     End Sub

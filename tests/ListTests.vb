@@ -49,7 +49,7 @@ Public Class ListTests
                                                                e.cmdSave.PerformClick()
                                                            End Sub)
                                       f.cmdAddNewItem.PerformClick()
-                                      ControlHandling.SetComboListBox(f.lstMain, "Zephyr Models")
+                                      Assert.Equal("Zephyr Models", f.lstMain.Text)
                                       d.OnForm(Of frmEdit)(Sub(e)
                                                                Field(Of TextBox)(e, "txtManufacturerName").Text = "Zephyr"
                                                                e.cmdSave.PerformClick()
