@@ -30,7 +30,7 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub ClosingWritesADailyBackupAndRemovesOldOnes()
+    Public Sub ExitWritesADailyBackupAndRemovesOldOnes()
         Dim d As Driver = Program.Start()
         Dim Backups As String = IO.Path.Combine(DataPath, "Backups")
         Dim Old As String = IO.Path.Combine(Backups, "AutoBackupDaily_20000101_000000.mdb")
@@ -45,8 +45,8 @@ Public Class BackupTests
         d.Run(Sub()
                   AppSpecific.SetSettingValue("DaysToKeepDailyBackups", "1")
                   AppSpecific.SetSettingValue("DateOfLastDailyBackup", "01/01/2001")
+                  Main.cmdExit.PerformClick()
               End Sub)
-        CloseAll()
         Assert.False(IO.File.Exists(Old))
         Assert.True(IO.File.Exists(Recent))
         Assert.Equal(2, IO.Directory.GetFiles(Backups, "AutoBackupDaily_*.mdb").Length)

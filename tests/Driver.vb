@@ -46,7 +46,7 @@ Public Class Driver
                          Ticker.Start()
                          Try
                              Action()
-                             Application.DoEvents()
+                             Windows.Forms.Application.DoEvents()
                          Catch ex As Exception
                              If Failure Is Nothing Then Failure = ex
                          End Try
@@ -63,7 +63,7 @@ Public Class Driver
     ''' answered by later ticks.
     ''' </summary>
     Private Sub Answer(sender As Object, e As EventArgs)
-        Dim Newest As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
+        Dim Newest As Form = Windows.Forms.Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
 
         If Newest Is Nothing OrElse Seen.Contains(Newest) Then Exit Sub
         Dim Handler As KeyValuePair(Of Type, Action(Of Form)) = Handlers.FirstOrDefault(Function(h) h.Key Is Newest.GetType)

@@ -86,7 +86,7 @@ Public Module Program
 
     Public Sub CloseAll()
         Call New Driver().Run(Sub()
-                                  For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
+                                  For Each f As Form In Windows.Forms.Application.OpenForms.Cast(Of Form).Reverse.ToList
                                       f.Close()
                                   Next
                               End Sub)
