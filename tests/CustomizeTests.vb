@@ -52,4 +52,43 @@ Public Class CustomizeTests
         d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
     End Sub
 
+    <Fact>
+    Public Sub AHiddenFieldShownAgainKeepsItsValues()
+        Dim d As Driver = Program.Start()
+        Dim Price As String = ""
+
+        For Each Name As String In {"Purchase Price - hidden", "Purchase Date - hidden"}
+            d.OnForm(Of frmCustomizeList)(Sub(f)
+                                              ControlHandling.SetComboListBox(f.lstMain, Name)
+                                              f.cmdEditSelectedItem.PerformClick()
+                                              f.cmdExit.PerformClick()
+                                          End Sub)
+            d.OnForm(Of frmCustomizeEdit)(Sub(f)
+                                              f.chkIsVisible.Checked = True
+                                              f.cmdSave.PerformClick()
+                                          End Sub)
+            d.Run(Sub() Main.cmdCustomize.PerformClick())
+        Next
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "UP")
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Tank Car")
+                                 Field(Of TextBox)(e, "txtPurchasePrice").Text = "12.5"
+                                 Field(Of DateTimePicker)(e, "dtpPurchaseDate").Value = New Date(2023, 4, 15)
+                                 e.cmdSave.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 Price = Field(Of TextBox)(e, "txtPurchasePrice").Text
+                                 Assert.Equal(New Date(2023, 4, 15), Field(Of DateTimePicker)(e, "dtpPurchaseDate").Value)
+                                 Assert.False(Field(Of CheckBox)(e, "chkSold").Checked)
+                                 e.cmdCancel.PerformClick()
+                             End Sub)
+        d.Run(Sub()
+                  Main.lvwMain.Items(0).Selected = True
+                  Main.cmdEditSelectedRollingStock.PerformClick()
+              End Sub)
+        Assert.Equal(Format(12.5D, "C"), Price)
+        Assert.Empty(d.Messages)
+    End Sub
+
 End Class
