@@ -32,4 +32,21 @@ Public Class StartTests
         Assert.False(IO.File.Exists(IO.Path.Combine(DataPath, "Temp.mdb")))
     End Sub
 
+    <Fact>
+    Public Sub TheLicenceScreenShowsTheAgreementAndTheLicence()
+        Dim d As Driver = Program.Start()
+        Dim Text As String = "", Status As String = ""
+
+        d.OnForm(Of frmLicense)(Sub(f)
+                                    Text = f.txtLicenseText.Text
+                                    Status = f.lblLicenseStatus.Text
+                                    f.cmdUpgradeLicense.PerformClick()
+                                    f.cmdOK.PerformClick()
+                                End Sub)
+        d.Run(Sub() Main.cmdLicense.PerformClick())
+        Assert.StartsWith("TRAIN DB PLUS - LICENSE AGREEMENT", Text)
+        Assert.StartsWith("Your current license is:  Standard (# ", Status)
+        Assert.Equal({"Your license has already been upgraded to Standard."}, d.Messages)
+    End Sub
+
 End Class
