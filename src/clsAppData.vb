@@ -143,7 +143,7 @@ Public Class clsAppData
 				CreateDB()
 			End If
 			' The licence agreement ships beside the program; the licence screens read it from here.
-			If Not IO.File.Exists(AppSpecific.GetLicenseTextFileSpec) Then My.Computer.FileSystem.CopyFile(AppSpecific.MakeFileSpec(AppDomain.CurrentDomain.BaseDirectory, AppSpecific.LicenseTextFileName), AppSpecific.GetLicenseTextFileSpec)
+			If Not IO.File.Exists(AppSpecific.GetLicenseTextFileSpec) Then My.Computer.FileSystem.CopyFile(AppSpecific.MakeFileSpec(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), AppSpecific.LicenseTextFileName), AppSpecific.GetLicenseTextFileSpec)
 		Catch ex As Exception
 			' trn is Nothing on the creation path, and also when the failure came before
 			' BeginTransaction. This inner Try absorbs the error that follows in that case, so

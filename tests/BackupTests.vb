@@ -1,15 +1,6 @@
 <Collection("Program")>
 Public Class BackupTests
 
-    Private Shared Sub AddCar(d As Driver)
-        d.OnForm(Of frmEdit)(Sub(e)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "UP")
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Tank Car")
-                                 e.cmdSave.PerformClick()
-                             End Sub)
-        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
-    End Sub
-
     <Fact>
     Public Sub RestoreBringsBackTheBackedUpRecords()
         Dim d As Driver = Program.Start()
@@ -17,7 +8,7 @@ Public Class BackupTests
 
         d.Files.Enqueue(Copy)
         d.Run(Sub() Main.cmdBackupData.PerformClick())
-        AddCar(d)
+        AddCar(d, "UP", "Tank Car")
         d.Files.Enqueue(Copy)
         d.Run(Sub()
                   Assert.Equal(1, Main.lvwMain.Items.Count)
@@ -57,7 +48,7 @@ Public Class BackupTests
     Public Sub EachStartCompactsTheDatabase()
         Dim d As Driver = Program.Start()
 
-        AddCar(d)
+        AddCar(d, "UP", "Tank Car")
         CloseAll()
         Execute("CREATE TABLE Filler AS WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 2000) SELECT i, hex(randomblob(100)) AS x FROM n")
         Execute("DROP TABLE Filler")
@@ -72,7 +63,7 @@ Public Class BackupTests
     Public Sub AFailedCompactLeavesTheDatabaseAsItWas()
         Dim d As Driver = Program.Start()
 
-        AddCar(d)
+        AddCar(d, "UP", "Tank Car")
         CloseAll()
         IO.Directory.CreateDirectory(IO.Path.Combine(DataPath, "Temp.mdb"))
         Try

@@ -69,14 +69,10 @@ Public Class CustomizeTests
                                           End Sub)
             d.Run(Sub() Main.cmdCustomize.PerformClick())
         Next
-        d.OnForm(Of frmEdit)(Sub(e)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "UP")
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Tank Car")
-                                 Field(Of TextBox)(e, "txtPurchasePrice").Text = "12.5"
-                                 Field(Of DateTimePicker)(e, "dtpPurchaseDate").Value = New Date(2023, 4, 15)
-                                 e.cmdSave.PerformClick()
-                             End Sub)
-        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        AddCar(d, "UP", "Tank Car", Sub(e)
+                                        Field(Of TextBox)(e, "txtPurchasePrice").Text = "12.5"
+                                        Field(Of DateTimePicker)(e, "dtpPurchaseDate").Value = New Date(2023, 4, 15)
+                                    End Sub)
         d.OnForm(Of frmEdit)(Sub(e)
                                  Price = Field(Of TextBox)(e, "txtPurchasePrice").Text
                                  Assert.Equal(New Date(2023, 4, 15), Field(Of DateTimePicker)(e, "dtpPurchaseDate").Value)

@@ -1,7 +1,7 @@
 <Collection("Program")>
 Public Class ImportExportTests
 
-    Private Shared ReadOnly DataFolder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    Private Shared ReadOnly DataFolder As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ImportExportTests).Assembly.Location), "data")
 
     Private Const CarsSql As String = "SELECT M.ManufacturerName, RS.ManufacturerStockNumber, RM.ReportingMarkName, RS.RoadNumber, RST.RollingStockTypeName, S.ScaleName, RS.Notes " &
         "FROM RollingStock RS LEFT JOIN Manufacturer M USING (ManufacturerID) LEFT JOIN ReportingMark RM USING (ReportingMarkID) " &
@@ -32,6 +32,15 @@ Public Class ImportExportTests
                                    f.cmdExit.PerformClick()
                                End Sub)
         d.Run(Sub() Main.cmdDataImports.PerformClick())
+    End Sub
+
+    Private Shared Sub Export(d As Driver, File As String)
+        d.Files.Enqueue(File)
+        d.OnForm(Of frmReportsAndDataExports)(Sub(f)
+                                                  f.cmdExportRollingStock.PerformClick()
+                                                  f.cmdExit.PerformClick()
+                                              End Sub)
+        d.Run(Sub() Main.cmdReportsAndDataExports.PerformClick())
     End Sub
 
     <Theory>
@@ -91,12 +100,7 @@ Public Class ImportExportTests
         Before = Cars()
         For Each Extension As String In {"csv", "psv"}
             Dim File As String = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & "." & Extension)
-            d.Files.Enqueue(File)
-            d.OnForm(Of frmReportsAndDataExports)(Sub(f)
-                                                      f.cmdExportRollingStock.PerformClick()
-                                                      f.cmdExit.PerformClick()
-                                                  End Sub)
-            d.Run(Sub() Main.cmdReportsAndDataExports.PerformClick())
+            Export(d, File)
             Assert.Equal("3 records successfully exported.", d.Messages.Last)
             Dim Lines As String() = IO.File.ReadAllLines(File)
             Dim Separator As String = If(Extension = "csv", ",", "|")
@@ -107,12 +111,7 @@ Public Class ImportExportTests
         Next
 
         ' A cancelled dialog writes nothing.
-        d.Files.Enqueue(Nothing)
-        d.OnForm(Of frmReportsAndDataExports)(Sub(f)
-                                                  f.cmdExportRollingStock.PerformClick()
-                                                  f.cmdExit.PerformClick()
-                                              End Sub)
-        d.Run(Sub() Main.cmdReportsAndDataExports.PerformClick())
+        Export(d, Nothing)
         Assert.Equal("Export cancelled.", d.Messages.Last)
     End Sub
 

@@ -69,12 +69,7 @@ Public Class ListTests
     Public Sub AReportingMarkInUseIsNotDeleted()
         Dim d As Driver = Program.Start()
 
-        d.OnForm(Of frmEdit)(Sub(e)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "CSX")
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Hopper")
-                                 e.cmdSave.PerformClick()
-                             End Sub)
-        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        AddCar(d, "CSX", "Hopper")
         InList(d, "Reporting Mark", Sub(f)
                                         ControlHandling.SetComboListBox(f.lstMain, "CSX")
                                         d.OnForm(Of frmEdit)(Sub(e)

@@ -84,6 +84,19 @@ Public Module Program
         d.Run(Sub() Main.Show())
     End Sub
 
+    ''' <summary>
+    ''' Adds New Rolling Stock with a reporting mark and a type, and whatever Fill sets besides.
+    ''' </summary>
+    Public Sub AddCar(d As Driver, Mark As String, Type As String, Optional Fill As Action(Of frmEdit) = Nothing)
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), Mark)
+                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), Type)
+                                 If Fill IsNot Nothing Then Fill(e)
+                                 e.cmdSave.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+    End Sub
+
     Public Sub CloseAll()
         Call New Driver().Run(Sub()
                                   For Each f As Form In Windows.Forms.Application.OpenForms.Cast(Of Form).Reverse.ToList

@@ -1,23 +1,16 @@
 <Collection("Program")>
 Public Class RollingStockTests
 
-    Private Shared Sub AddCar(d As Driver, Mark As String, Type As String, RoadNumber As String, Manufacturer As String)
-        d.OnForm(Of frmEdit)(Sub(f)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(f, "cboReportingMarkID"), Mark)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(f, "cboRollingStockTypeID"), Type)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(f, "cboManufacturerID"), Manufacturer)
-                                 Field(Of TextBox)(f, "txtRoadNumber").Text = RoadNumber
-                                 f.cmdSave.PerformClick()
-                             End Sub)
-        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
-    End Sub
-
     <Fact>
     Public Sub RollingStockIsAddedListedFilteredSortedEditedAndDeleted()
         Dim d As Driver = Program.Start()
 
-        AddCar(d, "BN", "Caboose", "77", "Kato")
-        AddCar(d, "ATSF", "Box Car", "1234", "Atlas")
+        For Each Car As String() In {({"BN", "Caboose", "77", "Kato"}), ({"ATSF", "Box Car", "1234", "Atlas"})}
+            AddCar(d, Car(0), Car(1), Sub(e)
+                                          Field(Of TextBox)(e, "txtRoadNumber").Text = Car(2)
+                                          ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboManufacturerID"), Car(3))
+                                      End Sub)
+        Next
         d.Run(Sub()
                   Assert.Equal({"ATSF", "BN"}, Texts(Main.lvwMain, 1))
                   Assert.Equal({"Box Car", "Caboose"}, Texts(Main.lvwMain, 3))

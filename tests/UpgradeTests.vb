@@ -53,12 +53,7 @@ Public Class UpgradeTests
         Assert.Equal(Version = 1, IO.File.Exists(IO.Path.Combine(DataPath, "Backups", "ManualBackup_1.mdb")))
 
         ' The new columns and lists take values.
-        d.OnForm(Of frmEdit)(Sub(e)
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboReportingMarkID"), "UP")
-                                 ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboRollingStockTypeID"), "Tank Car")
-                                 e.cmdSave.PerformClick()
-                             End Sub)
-        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        AddCar(d, "UP", "Tank Car")
         Execute("INSERT INTO UserList3 (UserList3Name, IsActive) VALUES ('Blue Box', 1); UPDATE RollingStock SET UserDefined8 = 'x', UserList3ID = 1")
         Assert.Equal("Blue Box", Query("SELECT UserList3Name FROM RollingStock JOIN UserList3 USING (UserList3ID)").Rows(0)(0))
     End Sub
