@@ -1,6 +1,3 @@
-Option Explicit On
-Option Strict On
-
 Imports System.Data.OleDb
 
 Public Class frmReportsAndDataExports

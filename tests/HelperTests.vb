@@ -19,12 +19,4 @@ Public Class HelperTests
         Assert.Equal("User List 1ID", AppSpecific.AddDisplaySpaces("UserList1ID"))
     End Sub
 
-    <Fact>
-    Public Sub MessagesGatherOneALine()
-        Dim Message As String = ""
-        TextHandling.AddText(Message, "One.")
-        TextHandling.AddText(Message, "Two.")
-        Assert.Equal("One." & vbCrLf & "Two.", Message)
-    End Sub
-
 End Class

@@ -54,6 +54,7 @@ Public Class ImportExportTests
 
         Import(d, IO.Path.Combine(DataFolder, File), If(IsWorkbook, "Cars", Nothing), Look:=Sub(f)
                                                                                                If IsWorkbook Then Assert.Equal({"Cars", "Other Sheet"}, f.cboWorksheet.Items.Cast(Of Object).Select(Function(i) i.ToString))
+                                                                                               Assert.Equal({"A", "IV"}, {f.cboReportingMark.Items(0).ToString, f.cboNotes.Items(256).ToString})
                                                                                                Assert.Equal({"1", "Manufacturer", "Stock Number"}, {0, 1, 2}.Select(Function(c) f.lvwMain.Items(0).SubItems(c).Text))
                                                                                            End Sub)
         Assert.Contains("3 records successfully imported.", d.Messages)
