@@ -29,12 +29,9 @@ Namespace Global.JRO
     ''' Writes a compacted copy of the source database to the destination, which must not exist.
     ''' </summary>
     Public Sub CompactDatabase(SourceConnection As String, Destconnection As String)
-      Dim SourceFileSpec As String = System.Data.OleDb.OleDbConnection.DataSourcePath(SourceConnection)
-
-      If Not IO.File.Exists(SourceFileSpec) Then Throw New IO.FileNotFoundException("Could not find file '" & SourceFileSpec & "'.")
-      Using Source As New SqliteConnection("Data Source=" & SourceFileSpec & ";Pooling=False")
+      Using Source As New System.Data.OleDb.OleDbConnection(SourceConnection)
         Source.Open()
-        Using cmd As New SqliteCommand("VACUUM INTO ?", Source)
+        Using cmd As New SqliteCommand("VACUUM INTO ?", Source.Sqlite)
           cmd.Parameters.Add(New SqliteParameter With {.Value = System.Data.OleDb.OleDbConnection.DataSourcePath(Destconnection)})
           cmd.ExecuteNonQuery()
         End Using
