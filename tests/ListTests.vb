@@ -83,4 +83,37 @@ Public Class ListTests
         Assert.Equal(1, Query("SELECT * FROM RollingStock").Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub AnInactiveEntryIsOfferedOnlyWhereItIsAlreadyChosen()
+        Dim d As Driver = Program.Start()
+        Dim Offered As New List(Of Boolean)
+        Dim Look = Sub(e As frmEdit) Offered.Add(Field(Of cboEx)(e, "cboColor1ID").Items.Cast(Of Object).Any(Function(i) i.ToString = "Purple"))
+
+        AddCar(d, "UP", "Tank Car", Sub(e)
+                                        ControlHandling.SetComboListBox(Field(Of cboEx)(e, "cboColor1ID"), "Purple")
+                                        Field(Of TextBox)(e, "txtRoadNumber").Text = "1"
+                                    End Sub)
+        InList(d, "Color", Sub(f)
+                               ControlHandling.SetComboListBox(f.lstMain, "Purple")
+                               d.OnForm(Of frmEdit)(Sub(e)
+                                                        Field(Of CheckBox)(e, "chkIsActive").Checked = False
+                                                        e.cmdSave.PerformClick()
+                                                    End Sub)
+                               f.cmdEditSelectedItem.PerformClick()
+                           End Sub)
+        AddCar(d, "UP", "Box Car", Sub(e)
+                                       Look(e)
+                                       Field(Of TextBox)(e, "txtRoadNumber").Text = "2"
+                                   End Sub)
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 Look(e)
+                                 e.cmdCancel.PerformClick()
+                             End Sub)
+        d.Run(Sub()
+                  Main.lvwMain.Items(0).Selected = True
+                  Main.cmdEditSelectedRollingStock.PerformClick()
+              End Sub)
+        Assert.Equal({False, True}, Offered)
+    End Sub
+
 End Class
