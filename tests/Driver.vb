@@ -5,13 +5,12 @@ Imports System.Threading
 
 ''' <summary>
 ''' Runs the program's forms on one UI thread, as the program does, and answers the modal windows
-''' they open from inside their message loops: each message box is recorded and answered (OK unless
-''' Buttons says otherwise), input boxes take Inputs, file dialogs take Files (Nothing cancels), and
-''' the program's own dialogs go to the handlers given with OnForm.
+''' they open from inside their message loops: each message box is recorded and answered OK, input
+''' boxes take Inputs, file dialogs take Files (Nothing cancels), and the program's own dialogs go to
+''' the handlers given with OnForm.
 ''' </summary>
 Public Class Driver
     Public ReadOnly Messages As New List(Of String)
-    Public ReadOnly Buttons As New Queue(Of String)
     Public ReadOnly Inputs As New Queue(Of String)
     Public ReadOnly Files As New Queue(Of String)
     Private ReadOnly Handlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
@@ -80,8 +79,7 @@ Public Class Driver
                                End Sub)
         ElseIf Newest.GetType.Name = "MessageBoxForm" Then
             Messages.Add(CStr(Newest.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)))
-            Dim Choice As String = If(Buttons.Count > 0, Buttons.Dequeue, "OK")
-            Newest.BeginInvoke(Sub() Click(Newest, Choice))
+            Newest.BeginInvoke(Sub() Click(Newest, "OK"))
         ElseIf Newest.GetType.Name = "DialogForm" Then
             Dim Dialog As Object = Newest.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Newest)
             Dim FileName As String = Files.Dequeue
