@@ -83,21 +83,21 @@ Public Class frmSystemSettings
         Dim ErrMsg As String = ""
         Dim OldMsg As String
         Dim Count As Integer
-        Dim DisplayName As String
+        Dim SettingName As String
 
         For Each ctl As Control In pnlMain.Controls
             If TypeOf ctl Is TextBox And ctl.Enabled Then
                 OldMsg = ErrMsg
-                DisplayName = AppSpecific.AddDisplaySpaces(ctl.Name.Substring(3))
-                Select Case ctl.Name.Substring(3)
+                SettingName = ctl.Name.Substring(3)
+                Select Case SettingName
                     Case "DaysToKeepDailyBackups", "MonthsToKeepMonthlyBackups"
                         If Not Integer.TryParse(ctl.Text.Trim, Count) OrElse Count < 0 Then
-                            AddText(ErrMsg, DisplayName & " must be a whole number of 0 or more.")
+                            AddText(ErrMsg, AppSpecific.AddDisplaySpaces(SettingName) & " must be a whole number of 0 or more.")
                         End If
                     Case Else
-                        ControlHandling.CheckTextBox(CType(ctl, TextBox), DisplayName, ErrMsg, 100, True)
+                        ControlHandling.CheckTextBox(CType(ctl, TextBox), AppSpecific.AddDisplaySpaces(SettingName), ErrMsg, 100, True)
                 End Select
-                pnlMain.Controls("lbl" & ctl.Name.Substring(3)).BackColor = If(ErrMsg = OldMsg, SystemColors.Control, WarningBackColor)
+                pnlMain.Controls("lbl" & SettingName).BackColor = If(ErrMsg = OldMsg, SystemColors.Control, WarningBackColor)
             End If
         Next
 
