@@ -89,6 +89,8 @@ Public Class clsAppData
 								' UserList8ID in a new database.
 								AddFieldListRecord("RollingStock", TableName & "ID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.ComboBox, trn), I + 33, False, False, 255, "", "", "")
 							Next I
+							BuildTable("LayoutVisit", "LayoutID Long NOT NULL REFERENCES Layout (LayoutID), VisitDate Date NOT NULL, Comments Text(255)", AppSpecific.TableTypeEnum.Primary)
+							BuildIndex("LayoutVisit", 1, "LayoutID ASC, VisitDate ASC", True)
 							' update FieldSpecs for RollingStock in TableList:
 							FieldList = AppSpecific.GetFieldSpecs("RollingStock", trn)
 							' This text must describe exactly the columns added above, so that the
@@ -711,10 +713,10 @@ Public Class clsAppData
 				AddFieldListRecord(TableName, "ScaleID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.ComboBox, Nothing), 5, True, False, 255, "", "", "")
 				AddFieldListRecord(TableName, "Comments", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.TextMultiLine, Nothing), 6, True, False, 255, "", "", "")
 			Case "LayoutVisit"
-				AddFieldListRecord(TableName, "LayoutVisitID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.SysID, Nothing), 1, True, True, 255, "", "", "")
-				AddFieldListRecord(TableName, "LayoutID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.SysText, Nothing), 2, True, True, 255, "", "", "")
-				AddFieldListRecord(TableName, "VisitDate", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.DatePicker, Nothing), 3, True, True, 255, "", "", "")
-				AddFieldListRecord(TableName, "Comments", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.TextMultiLine, Nothing), 4, True, False, 255, "", "", "")
+				AddFieldListRecord(TableName, "LayoutVisitID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.SysID, trn), 1, True, True, 255, "", "", "")
+				AddFieldListRecord(TableName, "LayoutID", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.SysText, trn), 2, True, True, 255, "", "", "")
+				AddFieldListRecord(TableName, "VisitDate", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.DatePicker, trn), 3, True, True, 255, "", "", "")
+				AddFieldListRecord(TableName, "Comments", AppSpecific.GetFieldTypeID(AppSpecific.FieldTypeEnum.TextMultiLine, trn), 4, True, False, 255, "", "", "")
 			Case Else
 				Throw New Exception("Unrecognized table name: " & TableName)
 		End Select

@@ -1237,7 +1237,6 @@ Public Class frmEdit
         Dim IsDefaultValue As Boolean
         Dim chk As CheckBox, cbo As cboEx, dtp As DateTimePicker,
             lst As ListBox, tb As TextBox, lbl As Label
-        Dim CheckBoxSetting As Boolean
         Dim intValue As Integer
         Dim DateValue As Date
 
@@ -1302,11 +1301,12 @@ Public Class frmEdit
                         chk.Name = "chk" & fl.FieldName
                         chk.Width = 25
                         If IsDefaultValue Then
-                            ' Boolean.TryParse accepts only "True" or "False" in any case, so "1"
-                            ' or "Yes" leave the box unchecked.
-                            If Boolean.TryParse(fl.DefaultValue, CheckBoxSetting) Then
-                                chk.Checked = CheckBoxSetting
-                            End If
+                            ' "True" or "Yes" checks the box and "False" or "No" leaves it
+                            ' unchecked, in any case: the defaults Customize accepts.
+                            Select Case fl.DefaultValue.Trim.ToUpper
+                                Case "TRUE", "YES"
+                                    chk.Checked = True
+                            End Select
                         End If
                         ctl = CType(chk, Control)
 

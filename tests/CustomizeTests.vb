@@ -2,11 +2,13 @@
 Public Class CustomizeTests
 
     <Fact>
-    Public Sub ADefaultColorStartsNewRecordsAndInsertBringsItBack()
+    Public Sub DefaultsOfAColorAndAYesNoFieldStartNewRecordsAndInsertBringsTheColorBack()
         Dim d As Driver = Program.Start()
 
         d.OnForm(Of frmCustomizeList)(Sub(f)
                                           ControlHandling.SetComboListBox(f.lstMain, "Color 1")
+                                          f.cmdEditSelectedItem.PerformClick()
+                                          ControlHandling.SetComboListBox(f.lstMain, "Needs Repair Or Adjustment")
                                           f.cmdEditSelectedItem.PerformClick()
                                           f.cmdExit.PerformClick()
                                       End Sub)
@@ -15,9 +17,14 @@ Public Class CustomizeTests
                                           ControlHandling.SetComboListBox(f.cboDefaultValue, "Blue")
                                           f.cmdSave.PerformClick()
                                       End Sub)
+        d.OnForm(Of frmCustomizeEdit)(Sub(f)
+                                          f.txtDefaultValue.Text = "yes"
+                                          f.cmdSave.PerformClick()
+                                      End Sub)
         d.Run(Sub() Main.cmdCustomize.PerformClick())
 
         d.OnForm(Of frmEdit)(Sub(e)
+                                 Assert.True(Field(Of CheckBox)(e, "chkNeedsRepairOrAdjustment").Checked)
                                  Dim Color As cboEx = Field(Of cboEx)(e, "cboColor1ID")
                                  Assert.Equal("Blue", Color.Text)
                                  Raise(Color, "OnKeyDown", New KeyEventArgs(Keys.Delete))

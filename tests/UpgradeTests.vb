@@ -6,8 +6,8 @@ Public Class UpgradeTests
     Private Const V3Columns As String = ",\s*(UserDefined[5-8] Text\(50\)( COLLATE JETTEXT)?|UserList\dID Long REFERENCES UserList\d ?\(UserList\dID\))"
 
     ''' <summary>
-    ''' Turns a new database back into one of version 1: without UserDefined5-8, UserList1-8 and
-    ''' their rows, and with the old spelling of Walthers and the old backup folder.
+    ''' Turns a new database back into one of version 1: without UserDefined5-8, UserList1-8,
+    ''' LayoutVisit and their rows, and with the old spelling of Walthers and the old backup folder.
     ''' </summary>
     Private Shared Sub MakeVersion1()
         Dim TableSql As String = CStr(Query("SELECT sql FROM sqlite_master WHERE name = 'RollingStock'").Rows(0)(0))
@@ -15,8 +15,8 @@ Public Class UpgradeTests
 
         Execute("PRAGMA foreign_keys = OFF; DROP TABLE RollingStock; " & Regex.Replace(TableSql, V3Columns, "") & "; " &
                 "DELETE FROM FieldList WHERE FieldName LIKE 'UserList_ID' OR FieldName IN ('UserDefined5', 'UserDefined6', 'UserDefined7', 'UserDefined8') " &
-                "OR TableListID IN (SELECT TableListID FROM TableList WHERE TableName LIKE 'UserList_'); " &
-                "DELETE FROM TableList WHERE TableName LIKE 'UserList_'; " &
+                "OR TableListID IN (SELECT TableListID FROM TableList WHERE TableName LIKE 'UserList_' OR TableName = 'LayoutVisit'); " &
+                "DELETE FROM TableList WHERE TableName LIKE 'UserList_' OR TableName = 'LayoutVisit'; DROP TABLE LayoutVisit; " &
                 "UPDATE TableList SET FieldSpecs = '" & Regex.Replace(FieldSpecs, V3Columns, "") & "' WHERE TableName = 'RollingStock'; " &
                 "UPDATE Manufacturer SET ManufacturerName = 'Walters' WHERE ManufacturerID = 5")
         For i As Integer = 1 To 8
@@ -33,10 +33,11 @@ Public Class UpgradeTests
         Dim d As Driver = Program.Start()
         Dim NewSpecs As String = CStr(Query("SELECT FieldSpecs FROM TableList WHERE TableName = 'RollingStock'").Rows(0)(0))
         Dim Accepted As Boolean = False
+        Dim Visits As String() = Nothing
 
         CloseAll()
         If Version = 1 Then MakeVersion1()
-        Execute("UPDATE Setting SET SettingValue = '" & Version.ToString & "' WHERE SettingName = 'DatabaseVersion'")
+        Execute("UPDATE Setting SET SettingValue = '" & Version.ToString & "' WHERE SettingName = 'DatabaseVersion'; INSERT INTO Layout (OwnerName) VALUES ('Club North')")
         d.OnForm(Of frmAcceptLicense)(Sub(f)
                                           Accepted = True
                                           f.chkAccept.Checked = True
@@ -56,6 +57,28 @@ Public Class UpgradeTests
         AddCar(d, "UP", "Tank Car")
         Execute("INSERT INTO UserList3 (UserList3Name, IsActive) VALUES ('Blue Box', 1); UPDATE RollingStock SET UserDefined8 = 'x', UserList3ID = 1")
         Assert.Equal("Blue Box", Query("SELECT UserList3Name FROM RollingStock JOIN UserList3 USING (UserList3ID)").Rows(0)(0))
+
+        ' The layout takes visits, one a day.
+        d.OnForm(Of frmList)(Sub(f)
+                                 d.OnForm(Of frmEdit)(Sub(e)
+                                                          For Each Comment As String In {"Ops night", "Again"}
+                                                              d.OnForm(Of frmEdit)(Sub(v)
+                                                                                       Field(Of DateTimePicker)(v, "dtpVisitDate").Value = New Date(2024, 5, 1)
+                                                                                       Field(Of TextBox)(v, "txtComments").Text = Comment
+                                                                                       v.cmdSave.PerformClick()
+                                                                                       If Comment = "Again" Then v.cmdCancel.PerformClick()
+                                                                                   End Sub)
+                                                              e.cmdSubAdd.PerformClick()
+                                                          Next
+                                                          Visits = e.lstSub.Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray
+                                                          e.cmdCancel.PerformClick()
+                                                      End Sub)
+                                 ControlHandling.SetComboListBox(f.lstMain, "Club North")
+                                 f.cmdEditSelectedItem.PerformClick()
+                                 f.cmdExit.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdLayouts.PerformClick())
+        Assert.Equal({"05/01/2024  Ops night"}, Visits)
     End Sub
 
 End Class
