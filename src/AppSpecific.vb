@@ -237,6 +237,7 @@ Module AppSpecific
             If rdr.Read Then
                 IDValue = rdr.GetInt32(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -260,7 +261,8 @@ Module AppSpecific
             Using scnLkup As New OleDb.OleDbConnection(AppSpecific.GetConnectionString)
                 scnLkup.Open()
                 SqlCmd = "SELECT " & TextFieldName & " FROM " & TableName & " WHERE " & TextFieldName & " = '" & FixApos(NameFieldValue) & "'"
-                Using scmLkup As OleDb.OleDbCommand = New OleDb.OleDbCommand(SqlCmd, scnLkup)
+                ' A transaction belongs to the shared connection, so its command runs there.
+                Using scmLkup As OleDb.OleDbCommand = New OleDb.OleDbCommand(SqlCmd, If(trn Is Nothing, scnLkup, cn))
                     scmLkup.Transaction = trn
                     Using rdr As OleDb.OleDbDataReader = scmLkup.ExecuteReader
                         If rdr.Read Then
@@ -292,6 +294,7 @@ Module AppSpecific
             If rdr.Read Then
                 TextValue = rdr.GetString(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -319,6 +322,7 @@ Module AppSpecific
             If rdr.Read Then
                 TableName = rdr.GetString(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -346,6 +350,7 @@ Module AppSpecific
             If rdr.Read Then
                 FieldSpecs = rdr.GetString(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -459,6 +464,7 @@ Module AppSpecific
             If rdr.Read Then
                 If Not IsDBNull(rdr.Item(0)) Then ID = rdr.GetInt32(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -499,6 +505,7 @@ Module AppSpecific
             If rdr.Read Then
                 SettingValue = rdr.GetString(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -630,6 +637,7 @@ Module AppSpecific
             If rdr.Read Then
                 ID = rdr.GetInt32(0)
             End If
+            rdr.Close()
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
@@ -760,6 +768,8 @@ Module AppSpecific
                 cn.Open()
             End If
         Catch ex As Exception
+            ' A connection that failed to open is dropped, so that the next call tries again.
+            cn = Nothing
             DisplayException(ex)
         End Try
 
@@ -784,6 +794,8 @@ Module AppSpecific
         Try
             CloseConnection()
             My.Computer.FileSystem.CopyFile(GetDBFileSpec(), BackupFileSpec, True)
+            ' The copy keeps the source's write time; old backups are found by the time they were made.
+            IO.File.SetLastWriteTime(BackupFileSpec, DateAndTime.Now)
         Catch ex As Exception
             DisplayException(ex)
         Finally
@@ -804,14 +816,14 @@ Module AppSpecific
 
         Try
             ' daily
-            If (DateDiff(DateInterval.Day, Convert.ToDateTime(GetSettingValue("DateOfLastDailyBackup")), Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 1) Then
+            If (DateDiff(DateInterval.Day, Convert.ToDateTime(GetSettingValue("DateOfLastDailyBackup"), Globalization.CultureInfo.InvariantCulture), Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 1) Then
                 BackupFileSpec = MakeFileSpec(BackupPath, DailyBackupPrefix & GetNumericDateString(Now) & "_" & GetNumericTimeString(Now) & ".mdb")
                 CreateBackup(BackupFileSpec)
                 If IsRegularBackup Then SetSettingValue("DateOfLastDailyBackup", Format(Now, "MM/dd/yyyy"))
             End If
 
             ' monthly
-            If (DateDiff(DateInterval.Month, Convert.ToDateTime(GetSettingValue("DateOfLastMonthlyBackup")), Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 1) Then
+            If (DateDiff(DateInterval.Month, Convert.ToDateTime(GetSettingValue("DateOfLastMonthlyBackup"), Globalization.CultureInfo.InvariantCulture), Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 1) Then
                 BackupFileSpec = MakeFileSpec(BackupPath, MonthlyBackupPrefix & GetNumericDateString(Now) & "_" & GetNumericTimeString(Now) & ".mdb")
                 CreateBackup(BackupFileSpec)
                 If IsRegularBackup Then SetSettingValue("DateOfLastMonthlyBackup", Format(Now, "MM/dd/yyyy"))

@@ -545,8 +545,8 @@ Public Module ControlHandling
     Else
       ' Zero-length, but not required, text is assumed valid.
 
-      ' If supplied string is longer than required maximum, complain
-      itextBad = (Length > MaxLength)
+      ' If supplied string is longer than required maximum, complain; a MaxLength of 0 sets none
+      itextBad = (MaxLength > 0 And Length > MaxLength)
       If itextBad Then
         AddText(Message, DisplayName & " may not exceed " & MaxLength.ToString & " characters.")
       End If

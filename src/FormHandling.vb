@@ -8,7 +8,7 @@ Public Module FormHandling
   ' TopLevel and its children (if applicable).  The tag property of the Control,
   ' ListBox item or CheckListItem is assigned to the current value of each object
   ' in the control, except for ListBoxes and CheckListBoxes.  The Tag value of a
-  ' source listbox is assigned to the collection of all its items, including the
+  ' source listbox is assigned to a copy of all its items, including the
   ' item count.  In the receiving listbox or checklistbox, this Tag value will be
   ' set to the total number of items in the listbox or checklistbox at the time of
   ' the save, which is ignored in initial form activation, but will be used at
@@ -37,10 +37,10 @@ Public Module FormHandling
         ctl.Tag = cbo.SelectedIndex
       ElseIf TypeOf ctl Is ListBox Then
         Dim lbx As ListBox = CType(ctl, ListBox)
-        ctl.Tag = lbx.Items
+        ctl.Tag = lbx.Items.Cast(Of Object).ToArray
       ElseIf TypeOf ctl Is ListView Then
         Dim lvw As ListView = CType(ctl, ListView)
-        ctl.Tag = lvw.SelectedIndices
+        ctl.Tag = lvw.SelectedIndices.Cast(Of Integer).ToArray
       Else
         ' intentionally blank
       End If
@@ -75,14 +75,14 @@ Public Module FormHandling
         differ = (ctl.Tag <> cbo.SelectedIndex)
       ElseIf TypeOf ctl Is ListBox And IncludeListBoxes Then
         Dim lbx As ListBox = CType(ctl, ListBox)
-        differ = Not (ctl.Tag.Equals(lbx.Items))
+        differ = Not CType(ctl.Tag, Object()).SequenceEqual(lbx.Items.Cast(Of Object))
       ElseIf TypeOf ctl Is ListView And IncludeListViews Then
         Dim lvw As ListView = CType(ctl, ListView)
-        differ = Not (ctl.Tag.Equals(lvw.SelectedIndices))
+        differ = Not CType(ctl.Tag, Integer()).SequenceEqual(lvw.SelectedIndices.Cast(Of Integer))
       Else
         ' intentionally blank
       End If
-      If Not differ And ctl.Controls.Count > 0 Then differ = HasChanged(ctl)       ' Recursively process all other controls.
+      If Not differ And ctl.Controls.Count > 0 Then differ = HasChanged(ctl, IncludeListBoxes, IncludeListViews)       ' Recursively process all other controls.
       ' Exit at once, since the next control's comparison would overwrite differ.
       If differ Then Exit For
     Next

@@ -82,7 +82,7 @@ Public Class frmCustomizeEdit
                     ' Temp is reused here as the parse target. This is only harmless because .Left
                     ' has already been set from it. A blank or non-integer default leaves the list
                     ' unselected.
-                    If Integer.TryParse(CStr(dr("DefaultValue")), Temp) Then
+                    If Integer.TryParse(dr("DefaultValue").ToString, Temp) Then
                         SetComboListBox(cboDefaultValue, Convert.ToInt32(dr("DefaultValue")))
                     End If
                 Else

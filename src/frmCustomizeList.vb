@@ -149,6 +149,8 @@ Public Class frmCustomizeList
             Else
                 ' This route is used when a new field is added so the new field can be automatically selected:
                 SetComboListBox(lstMain, NewItemKey)
+                ' Later reloads, after a move or an edit, keep the user's selection instead.
+                NewItemKey = -1
 
                 ' Scroll to the selected item:
                 If lstMain.SelectedIndices.Count > 0 Then

@@ -1278,7 +1278,7 @@ Public Class frmEdit
                     ' MaximumTextLength is compared with the trimmed text length in DataOK, so a
                     ' value of 0 rejects any non-empty entry.
                     .MaximumTextLength = ZeroIfNull(dr("MaximumTextLength"))
-                    .DefaultValue = CStr(dr("DefaultValue"))
+                    .DefaultValue = dr("DefaultValue").ToString
                     .MinimumValue = CStr(dr("MinimumValue"))
                     .MaximumValue = CStr(dr("MaximumValue"))
                 End With
@@ -1347,7 +1347,8 @@ Public Class frmEdit
                         lst.Width = DataWidth
                         If IsDefaultValue Then
                             If Integer.TryParse(fl.DefaultValue, intValue) Then
-                                lst.SelectedIndex = intValue
+                                ' As for combos, the default is a lookup key, not an index.
+                                ControlHandling.SetComboListBox(lst, intValue)
                             End If
                         End If
                         ctl = CType(lst, Control)

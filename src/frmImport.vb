@@ -351,6 +351,7 @@ Public Class frmImport
 				' returns -1, and the caller then adds the entry.
 				MyReturnValue = rdr.GetInt32(0)
 			End If
+			rdr.Close()
 			rdr = Nothing
 			cmd.Dispose()
 			cmd = Nothing

@@ -39,6 +39,8 @@ Public Class frmPickComboBox
         If ReturnSelection Then
             Dim sProgramName As String = Caller.Name
         End If
+        ' ShowDialog returns OK for Select and Cancel for Cancel.
+        Me.DialogResult = If(ReturnSelection, DialogResult.OK, DialogResult.Cancel)
         Me.Close()
     End Sub
 

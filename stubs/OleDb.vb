@@ -315,6 +315,9 @@ Namespace Global.System.Data.OleDb
       Return CStr(Item(Ordinal))
     End Function
 
+    Public Sub Close()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
     End Sub
 

@@ -34,9 +34,16 @@ Public Class BackupTests
         IO.File.SetLastWriteTime(Old, Now.AddDays(-3))
         IO.File.WriteAllText(Recent, "")
         d.Run(Sub()
+                  ' The date is kept month first, whatever the regional setting.
+                  Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                  Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
                   AppSpecific.SetSettingValue("DaysToKeepDailyBackups", "1")
-                  AppSpecific.SetSettingValue("DateOfLastDailyBackup", "01/01/2001")
-                  Main.cmdExit.PerformClick()
+                  AppSpecific.SetSettingValue("DateOfLastDailyBackup", "12/31/2001")
+                  Try
+                      Main.cmdExit.PerformClick()
+                  Finally
+                      Threading.Thread.CurrentThread.CurrentCulture = Culture
+                  End Try
               End Sub)
         Assert.False(IO.File.Exists(Old))
         Assert.True(IO.File.Exists(Recent))

@@ -38,6 +38,29 @@ Public Class CustomizeTests
     End Sub
 
     <Fact>
+    Public Sub ALookupFieldWithNoStoredDefaultOpensInCustomizeAndOnTheEditForm()
+        Dim d As Driver = Program.Start()
+
+        Execute("UPDATE FieldList SET DefaultValue = NULL WHERE FieldName = 'ScaleID'")
+        d.OnForm(Of frmCustomizeList)(Sub(f)
+                                          ControlHandling.SetComboListBox(f.lstMain, "Scale")
+                                          f.cmdEditSelectedItem.PerformClick()
+                                          f.cmdExit.PerformClick()
+                                      End Sub)
+        d.OnForm(Of frmCustomizeEdit)(Sub(f)
+                                          Assert.Equal(-1, f.cboDefaultValue.SelectedIndex)
+                                          f.cmdCancel.PerformClick()
+                                      End Sub)
+        d.Run(Sub() Main.cmdCustomize.PerformClick())
+        d.OnForm(Of frmEdit)(Sub(e)
+                                 Assert.NotNull(Field(Of cboEx)(e, "cboScaleID"))
+                                 e.cmdCancel.PerformClick()
+                             End Sub)
+        d.Run(Sub() Main.cmdAddNewRollingStock.PerformClick())
+        Assert.Empty(d.Messages)
+    End Sub
+
+    <Fact>
     Public Sub MovingAFieldDownSwapsItsPlaceOnTheEditForm()
         Dim d As Driver = Program.Start()
         Dim Order As String() = Nothing
