@@ -228,7 +228,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim IDValue As Integer = RtnIfRecNotFnd
-        Dim ex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(SqlCmd, cn)
@@ -241,8 +240,7 @@ Module AppSpecific
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -253,7 +251,6 @@ Module AppSpecific
     Public Function LookupTableRecordExists(TableName As String, NameFieldValue As String, Optional trn As OleDb.OleDbTransaction = Nothing) As Boolean
 
         Dim RecordFound As Boolean = False
-        Dim ex As Exception
         Dim SqlCmd As String
         Dim TextFieldName As String = TableName & "Name"
 
@@ -272,8 +269,7 @@ Module AppSpecific
                 End Using
             End Using
 
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -285,7 +281,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim TextValue As String = ""
-        Dim ex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(SqlCmd, cn)
@@ -298,8 +293,7 @@ Module AppSpecific
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -313,7 +307,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim TableName As String = ""
-        Dim ex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(SqlCmd, cn)
@@ -326,8 +319,7 @@ Module AppSpecific
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -340,7 +332,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim FieldSpecs As String = ""
-        Dim ex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(SqlCmd, cn)
@@ -354,8 +345,7 @@ Module AppSpecific
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -456,7 +446,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim ID As Integer = ReturnOnFailure
-        Dim exex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(sqlText, cn)
@@ -469,8 +458,7 @@ Module AppSpecific
             scm.Dispose()
             scm = Nothing
         Catch ex As Exception
-            exex = ex
-            DisplayException(exex)
+            DisplayException(ex)
         End Try
 
         Return ID
@@ -496,7 +484,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim SettingValue As String = ""
-        Dim exex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(SqlText, cn)
@@ -510,8 +497,7 @@ Module AppSpecific
             scm.Dispose()
             scm = Nothing
         Catch ex As Exception
-            exex = ex
-            DisplayException(exex)
+            DisplayException(ex)
         End Try
 
         Return SettingValue
@@ -522,7 +508,6 @@ Module AppSpecific
 
         Dim UpdateCmd As String = "UPDATE Setting SET SettingValue = ? WHERE SettingName = ?"
         Dim ucm As OleDb.OleDbCommand
-        Dim exex As Exception
 
         Try
             ucm = New OleDb.OleDbCommand(UpdateCmd, cn)
@@ -532,8 +517,7 @@ Module AppSpecific
             ucm.Dispose()
             ucm = Nothing
         Catch ex As Exception
-            exex = ex
-            DisplayException(exex)
+            DisplayException(ex)
         End Try
 
     End Sub
@@ -613,12 +597,10 @@ Module AppSpecific
 
     Public Function GetLicenseText() As String
         GetLicenseText = ""
-        Dim ex As Exception
 
         Try
             GetLicenseText = My.Computer.FileSystem.ReadAllText(GetLicenseTextFileSpec, System.Text.Encoding.ASCII)
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -629,7 +611,6 @@ Module AppSpecific
         Dim scm As OleDb.OleDbCommand
         Dim rdr As OleDb.OleDbDataReader
         Dim ID As Integer = 0
-        Dim ex As Exception
 
         Try
             scm = New OleDb.OleDbCommand(sqlText, cn)
@@ -641,8 +622,7 @@ Module AppSpecific
             rdr = Nothing
             scm.Dispose()
             scm = Nothing
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
@@ -707,15 +687,13 @@ Module AppSpecific
 
     Public Sub WriteTextFile(FileSpec As String, FileContents As String, Optional Append As Boolean = True)
         Dim sw As IO.StreamWriter
-        Dim ex As Exception
 
         Try
             sw = My.Computer.FileSystem.OpenTextFileWriter(FileSpec, Append, System.Text.Encoding.ASCII)
             sw.WriteLine(FileContents)
             sw.Close()
             sw.Dispose()
-        Catch exex As Exception
-            ex = exex
+        Catch ex As Exception
             DisplayException(ex)
         End Try
 
