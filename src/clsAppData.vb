@@ -52,7 +52,7 @@ Public Class clsAppData
 					' Any version below 3 is stamped as 3, but only a version-1 database receives
 					' the v3 columns and tables. A version-2 database only gets the new stamp and
 					' the LicenseAccepted reset. Version 3 and above pass through with no change.
-					Case Is < 3
+					Case Is < AppSpecific.NewDBVersion
 						' Every database step up to the Commit runs in this transaction, so a
 						' failure rolls back the schema changes and the version stamp together,
 						' and the upgrade is attempted again on the next start. The backup file
@@ -129,7 +129,7 @@ Public Class clsAppData
 						' The version is stamped last and inside the transaction, so it reads 3
 						' only if every step above succeeded. The value must match the
 						' DatabaseVersion seeded for new databases in PopulateTable.
-						cmd.CommandText = "UPDATE Setting Set SettingValue = '" & (3).ToString & "' WHERE SettingName = 'DatabaseVersion'"
+						cmd.CommandText = "UPDATE Setting Set SettingValue = '" & AppSpecific.NewDBVersion.ToString & "' WHERE SettingName = 'DatabaseVersion'"
 						cmd.ExecuteNonQuery()
 						' Sets the same value a new database is seeded with.
 						cmd.CommandText = "UPDATE Setting Set SettingValue = 'False' WHERE SettingName = 'LicenseAccepted'"
@@ -183,8 +183,8 @@ Public Class clsAppData
 		' builds "CREATE TABLE Color (ColorID AutoIncrement PRIMARY KEY NOT NULL, ColorName
 		' Text(50) UNIQUE NOT NULL, IsActive YesNo)". Every caller here uses the default, so each
 		' table's key is named TableName & "ID", which the REFERENCES clauses rely on.
-		Dim ErrorString As String = "CREATE TABLE " & TableName & " (" & If(StandardPrimaryKey, TableName & "ID AutoIncrement PRIMARY KEY NOT NULL, ", "") & FieldSpecs & ")"
-		Dim cmd As New OleDb.OleDbCommand(ErrorString, AppSpecific.cn)
+		Dim SqlText As String = "CREATE TABLE " & TableName & " (" & If(StandardPrimaryKey, TableName & AppSpecific.StandardKeyStub, "") & FieldSpecs & ")"
+		Dim cmd As New OleDb.OleDbCommand(SqlText, AppSpecific.cn)
 		Try
 			cmd.Transaction = trn
 			cmd.ExecuteNonQuery()
@@ -200,8 +200,8 @@ Public Class clsAppData
 	Private Sub AddRecord(ByVal TableName As String, ByVal FieldList As String, ByVal ValueList As String)
 		' FieldList and ValueList are inserted as given, so the caller must already have quoted
 		' any string values, for example "'East Yard', 50, 2000".
-		Dim ErrorString As String = "INSERT INTO " & TableName & " (" & FieldList & ") VALUES (" & ValueList & ")"
-		Dim cmd As New OleDb.OleDbCommand(ErrorString, AppSpecific.cn)
+		Dim SqlText As String = "INSERT INTO " & TableName & " (" & FieldList & ") VALUES (" & ValueList & ")"
+		Dim cmd As New OleDb.OleDbCommand(SqlText, AppSpecific.cn)
 		Try
 			cmd.Transaction = trn
 			cmd.ExecuteNonQuery()
@@ -215,8 +215,8 @@ Public Class clsAppData
 		' A Boolean joined with & becomes "True" or "False", which Jet SQL reads as YesNo values.
 		' NameValue goes inside the quotes as given, so a seeded name must not contain an
 		' apostrophe.
-		Dim ErrorString As String = "INSERT INTO " & TableName & " (" & TableName & "Name, IsActive) VALUES ('" & NameValue & "', " & IsActive & ")"
-		Dim cmd As New OleDb.OleDbCommand(ErrorString, AppSpecific.cn)
+		Dim SqlText As String = "INSERT INTO " & TableName & " (" & TableName & "Name, IsActive) VALUES ('" & NameValue & "', " & IsActive & ")"
+		Dim cmd As New OleDb.OleDbCommand(SqlText, AppSpecific.cn)
 		Try
 			cmd.Transaction = trn
 			cmd.ExecuteNonQuery()
@@ -250,11 +250,11 @@ Public Class clsAppData
 	''' </summary>
 	Private Sub AddFieldListRecord(ByVal TableName As String, ByVal FieldName As String, ByVal FieldTypeID As Integer, ByVal FieldPosition As Integer,
 			ByVal IsVisible As Boolean, ByVal IsRequired As Boolean, ByVal MaximumTextLength As String, ByVal DefaultValue As String, ByVal MinimumValue As String, ByVal MaximumValue As String)
-		Dim ErrorString As String = "INSERT INTO FieldList (" & AppSpecific.GetFieldList(AppSpecific.GetFieldSpecs("FieldList", trn)) & ") VALUES (" &
+		Dim SqlText As String = "INSERT INTO FieldList (" & AppSpecific.GetFieldList(AppSpecific.GetFieldSpecs("FieldList", trn)) & ") VALUES (" &
 				AppSpecific.GetTableListID(TableName, trn) & ", '" & FieldName & "', '" & CreateDisplayName(FieldName, FieldTypeID) & "', " &
 				FieldTypeID & ", " & FieldPosition & ", " & IsVisible & ", " & IsRequired & ", " & MaximumTextLength & ", '" & DefaultValue & "', '" &
 				MinimumValue & "', '" & MaximumValue & "')"
-		Dim cmd As New OleDb.OleDbCommand(ErrorString, AppSpecific.cn)
+		Dim cmd As New OleDb.OleDbCommand(SqlText, AppSpecific.cn)
 		cmd.Transaction = trn
 		cmd.ExecuteNonQuery()
 		cmd.Dispose()
@@ -264,8 +264,8 @@ Public Class clsAppData
 		' For example, BuildIndex("RollingStock", 3, "YardLocationID ASC", False) builds "CREATE
 		' INDEX IX_RollingStock_3 ON RollingStock (YardLocationID ASC)". The name comes only from
 		' the table and the sequence, so IndexSequence must be unique per table.
-		Dim ErrorString As String = "CREATE " & If(UniqueIndex, "UNIQUE ", "") & "INDEX IX_" & TableName & "_" & IndexSequence.ToString & " ON " & TableName & " (" & ColumnSpec & ")"
-		Dim cmd As New OleDb.OleDbCommand(ErrorString, AppSpecific.cn)
+		Dim SqlText As String = "CREATE " & If(UniqueIndex, "UNIQUE ", "") & "INDEX IX_" & TableName & "_" & IndexSequence.ToString & " ON " & TableName & " (" & ColumnSpec & ")"
+		Dim cmd As New OleDb.OleDbCommand(SqlText, AppSpecific.cn)
 		Try
 			cmd.Transaction = trn
 			cmd.ExecuteNonQuery()
@@ -504,13 +504,13 @@ Public Class clsAppData
 				AddLUTableRecord(TableName, "Paper/Cardboard Box", True)
 				AddLUTableRecord(TableName, "Plastic Jewel Case w/ Cardboard Sleeve", True)
 			Case "Publication"
-				AddLUTableRecord(TableName, "~ Book or other one-time publication", True)
+				AddLUTableRecord(TableName, AppSpecific.BookOrOtherOneTimePublicationText, True)
 				AddLUTableRecord(TableName, "Classic Toy Trains", True)
 				AddLUTableRecord(TableName, "Model Railroad Craftsman", True)
 				AddLUTableRecord(TableName, "NMRA Magazine", True)
 				AddLUTableRecord(TableName, "Scale Rails", True)
 			Case "ReportingMark"
-				AddLUTableRecord(TableName, "~ Undecorated", True)
+				AddLUTableRecord(TableName, AppSpecific.UndecoratedText, True)
 				AddLUTableRecord(TableName, "AMTK", True)
 				AddLUTableRecord(TableName, "ATSF", True)
 				AddLUTableRecord(TableName, "B&O", True)
@@ -670,7 +670,7 @@ Public Class clsAppData
 			Case "Setting"
 				' This must equal the version the upgrade stamps in New; a lower value would send
 				' a new database through the upgrade on its next start.
-				AddRecord(TableName, FieldList, "'DatabaseVersion', '" & (3).ToString & "', True")
+				AddRecord(TableName, FieldList, "'DatabaseVersion', '" & AppSpecific.NewDBVersion.ToString & "', True")
 				AddRecord(TableName, FieldList, "'LicenseAccepted', 'False', True")
 				AddRecord(TableName, FieldList, "'BackupsCompletedAtLastShutDown', 'True', True")
 				AddRecord(TableName, FieldList, "'DateOfLastDailyBackup', '01/01/2001', True")
