@@ -23,7 +23,7 @@ Public Class frmCustomizeEdit
         Dim dr As DataRow
         Dim da As OleDbDataAdapter
         Dim dt As New DataTable
-        Dim Temp As Integer
+        Dim DefaultValueKey As Integer
 
         Try
             da = New OleDbDataAdapter(sqlCmd, cn)
@@ -33,7 +33,7 @@ Public Class frmCustomizeEdit
                 MsgBox("Field settings not found.")
             Else
                 dr = dt.Rows(0)
-                Me.Text = CStr("Customize " & dr("DisplayName") & " settings.")
+                Me.Text = "Customize " & dr("DisplayName") & " settings."
 
                 Me.FieldListID = CInt(dr("FieldListID"))
                 SetTextBox(txtFieldListID, CStr(Me.FieldListID))
@@ -56,17 +56,17 @@ Public Class frmCustomizeEdit
                 SetCheckBox(chkIsRequired, dr, "IsRequired")
                 SetTextBox(txtMaximumTextLength, dr, "MaximumTextLength")
 
-                'Field type 12 takes its default value from a lookup list, other types from a text box
-                Temp = txtMaximumTextLength.Left
+                'A combo box field takes its default value from a lookup list, other types from a text box
+                Dim DefaultValueLeft As Integer = txtMaximumTextLength.Left
                 ' Whichever default-value control is used is moved to the left edge and width of
                 ' the text-length box, so it fills the row instead of its designer half.
-                Dim Temp2 As Integer = txtMaximumTextLength.Width
+                Dim DefaultValueWidth As Integer = txtMaximumTextLength.Width
 
-                If FieldTypeId = 12 Then
+                If FieldTypeId = FieldTypeEnum.ComboBox Then
                     Me.txtDefaultValue.Visible = False
                     With Me.cboDefaultValue
-                        .Left = Temp
-                        .Width = Temp2
+                        .Left = DefaultValueLeft
+                        .Width = DefaultValueWidth
                         ' The lookup table name comes from the field name. The list is filled from
                         ' the columns <TableName>ID and <TableName>Name, so the table must have
                         ' both.
@@ -77,19 +77,17 @@ Public Class frmCustomizeEdit
                             Case Else
                                 .WhereClause = " IsActive"
                         End Select
-                        .Populate(.TableName, (.TableName) & "ID", (.TableName) & "Name", .WhereClause, True, False)
+                        .Populate(.TableName, .TableName & "ID", .TableName & "Name", .WhereClause, True, False)
                     End With
-                    ' Temp is reused here as the parse target. This is only harmless because .Left
-                    ' has already been set from it. A blank or non-integer default leaves the list
-                    ' unselected.
-                    If Integer.TryParse(dr("DefaultValue").ToString, Temp) Then
-                        SetComboListBox(cboDefaultValue, Convert.ToInt32(dr("DefaultValue")))
+                    ' A blank or non-integer default leaves the list unselected.
+                    If Integer.TryParse(dr("DefaultValue").ToString, DefaultValueKey) Then
+                        SetComboListBox(cboDefaultValue, DefaultValueKey)
                     End If
                 Else
                     Me.cboDefaultValue.Visible = False
                     With Me.txtDefaultValue
-                        .Left = Temp
-                        .Width = Temp2
+                        .Left = DefaultValueLeft
+                        .Width = DefaultValueWidth
                         SetTextBox(txtDefaultValue, dr, "DefaultValue")
                     End With
                 End If
@@ -146,7 +144,7 @@ Public Class frmCustomizeEdit
                 cm.ExecuteNonQuery()
                 cm.CommandText = sqlCmd & "IsRequired = " & CStr(chkIsRequired.Checked) & WhereClause
                 cm.ExecuteNonQuery()
-                If Me.FieldTypeId = 12 Then
+                If Me.FieldTypeId = FieldTypeEnum.ComboBox Then
                     If cboDefaultValue.SelectedIndex > -1 Then
                         cm.CommandText = sqlCmd & "DefaultValue = ?" & WhereClause
                         cm.Parameters.AddWithValue("@DefaultValue", CStr(GetComboListBoxItemValue(cboDefaultValue)))
@@ -185,8 +183,8 @@ Public Class frmCustomizeEdit
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         If HasChanged(Me, True, True) Then
-            ' DefaultButton2 makes Cancel the default, so pressing Enter keeps the edits.
-            If MsgBox("Values have changed - OK to discard changes?", MsgBoxStyle.OkCancel Or MsgBoxStyle.DefaultButton2, "Warning: unsaved changes") <> MsgBoxResult.Ok Then
+            ' ConfirmStyle makes Cancel the default, so pressing Enter keeps the edits.
+            If MsgBox("Values have changed - OK to discard changes?", ConfirmStyle, "Warning: unsaved changes") <> MsgBoxResult.Ok Then
                 Exit Sub
             End If
         End If
@@ -235,9 +233,9 @@ Public Class frmCustomizeEdit
         Me.lblDisplayName.BackColor = If(ErrorString = TestString, SystemColors.Control, WarningBackColor)
 
         TestString = ErrorString
-        ' Field types 4 and 5 keep leading and trailing spaces, and those spaces count toward the
-        ' 20-character limit below.
-        If Me.FieldTypeId <> 5 And Me.FieldTypeId <> 4 Then
+        ' Single- and multi-line text fields keep leading and trailing spaces, and those spaces
+        ' count toward the length limit below.
+        If Me.FieldTypeId <> FieldTypeEnum.TextMultiLine And Me.FieldTypeId <> FieldTypeEnum.TextSingleLine Then
             Me.txtDefaultValue.Text = Me.txtDefaultValue.Text.Trim
         End If
         If Me.txtDefaultValue.Text.IndexOf("'") > -1 Then
@@ -245,69 +243,69 @@ Public Class frmCustomizeEdit
         End If
         With txtDefaultValue.Text
             Select Case Me.FieldTypeId
-                ' Types 1 to 3, 12 and 13 are checked only for apostrophes.
-                Case 1 To 3
-                Case 11
+                ' System, combo box and list box fields are checked only for apostrophes.
+                Case FieldTypeEnum.SysID To FieldTypeEnum.SysDate
+                Case FieldTypeEnum.DatePicker
                     'Date field type
                     If .Trim.Length > 0 And Not Date.TryParse(txtDefaultValue.Text, TestDate) Then
-                        AddText(ErrorString, CStr(txtDisplayName.Text &
-                            " default value must be a valid date or left blank or left blank."))
+                        AddText(ErrorString, txtDisplayName.Text &
+                            " default value must be a valid date or left blank or left blank.")
                     End If
-                Case 12
-                Case 13
-                Case 14
+                Case FieldTypeEnum.ComboBox
+                Case FieldTypeEnum.ListBox
+                Case FieldTypeEnum.CheckBox
                     'Yes/No field type
                     If txtDefaultValue.Text.Trim().Length > 0 Then
-                        ' No Trim is needed here because type 14 was already trimmed above.
+                        ' No Trim is needed here because Yes/No fields were already trimmed above.
                         Select Case txtDefaultValue.Text.ToUpper
                             Case "TRUE", "FALSE", "YES", "NO" ' OK
                             Case Else
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be 'True', 'False', 'Yes', or 'No', or left blank."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be 'True', 'False', 'Yes', or 'No', or left blank.")
                         End Select
                     End If
                 Case Else
-                    Dim DefaultValue As String = CStr(txtDefaultValue.Text)
+                    Dim DefaultValue As String = txtDefaultValue.Text
                     Dim MaxLen As Integer = DefaultValue.Length
                     Dim HasValue As Boolean = DefaultValue.Trim.Length > 0
 
-                    ' A value of 20 characters passes and 21 characters fails.
-                    If MaxLen > 20 Then
-                        AddText(ErrorString, CStr(txtDisplayName.Text &
+                    ' A value of MaximumDefaultValueLength characters passes and one more fails.
+                    If MaxLen > MaximumDefaultValueLength Then
+                        AddText(ErrorString, txtDisplayName.Text &
                             " default value must not exceed " &
-                            (20).ToString & " characters."))
+                            MaximumDefaultValueLength.ToString & " characters.")
                     End If
 
                     Select Case Me.FieldTypeId
-                        Case 9
+                        Case FieldTypeEnum.TextCurrency
                             'Currency field type
                             If HasValue And Not Decimal.TryParse(DefaultValue.Replace(CurrencySymbol, ""), TestCurrency) Then
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be a valid currency amount."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be a valid currency amount.")
                             End If
-                        Case 10
+                        Case FieldTypeEnum.TextDate
                             'Date field type
                             If HasValue And Not Date.TryParse(DefaultValue, TestDate) Then
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be a valid date."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be a valid date.")
                             End If
-                        Case 8
+                        Case FieldTypeEnum.TextDouble
                             'Double field type
                             If HasValue And Not Double.TryParse(DefaultValue, TestDouble) Then
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be between " & Double.MinValue.ToString & " and " & Double.MaxValue.ToString & "."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be between " & Double.MinValue.ToString & " and " & Double.MaxValue.ToString & ".")
                             End If
-                        Case 6
+                        Case FieldTypeEnum.TextInt
                             'Integer field type
                             If HasValue And Not Integer.TryParse(DefaultValue, TestInteger) Then
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be between " & Integer.MinValue.ToString & " and " & Integer.MaxValue.ToString & "."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be between " & Integer.MinValue.ToString & " and " & Integer.MaxValue.ToString & ".")
                             End If
-                        Case 7
+                        Case FieldTypeEnum.TextSingle
                             'Single field type
                             If HasValue And Not Single.TryParse(DefaultValue, TestSingle) Then
-                                AddText(ErrorString, CStr(txtDisplayName.Text &
-                                    " default value must be between " & Single.MinValue.ToString & " and " & Single.MaxValue.ToString & "."))
+                                AddText(ErrorString, txtDisplayName.Text &
+                                    " default value must be between " & Single.MinValue.ToString & " and " & Single.MaxValue.ToString & ".")
                             End If
                     End Select
             End Select
