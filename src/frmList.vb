@@ -10,10 +10,6 @@ Public Class frmList
     Public ReadOnly Property TableDisplayName As String
     Public ReadOnly Property IsArticleTable As Boolean = False
     Public ReadOnly Property IsLoadFinished As Boolean = False
-    ''' <summary>
-    ''' These values must stay 1, 2 and 3, because PopulateList compares the selected combo value
-    ''' against those literal numbers.
-    ''' </summary>
     Private Enum ShowEnum
         InTitleOrKeyWords = 1
         InTitle = 2
@@ -44,7 +40,7 @@ Public Class frmList
         End If
 
         PopulateList()
-        SetControls2()
+        SetSearchControls()
 
         _IsLoadFinished = True
     End Sub
@@ -69,7 +65,7 @@ Public Class frmList
         Me.Close()
     End Sub
     Private Sub cboShowRecords_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboShowRecords.SelectedIndexChanged
-        ' During load, SetControls2 sets SelectedIndex to 0 after PopulateList has already run.
+        ' During load, SetSearchControls sets SelectedIndex to 0 after PopulateList has already run.
         ' This guard stops a second, redundant query.
         If IsLoadFinished Then PopulateList()
     End Sub
@@ -191,14 +187,14 @@ Public Class frmList
                 ' provider.
                 strSearchTerm = $"%{strSearchTerm}%"
                 Select Case ControlHandling.GetComboListBoxItemValue(cboShowRecords)
-                    Case 1
+                    Case ShowEnum.InTitleOrKeyWords
                         strSQL &= "WHERE (Title LIKE ?) OR (KeyWords LIKE ?) "
                         lstParams.Add(strSearchTerm)
                         lstParams.Add(strSearchTerm)
-                    Case 2
+                    Case ShowEnum.InTitle
                         strSQL &= "WHERE Title LIKE ? "
                         lstParams.Add(strSearchTerm)
-                    Case 3
+                    Case ShowEnum.InKeyWords
                         strSQL &= "WHERE KeyWords LIKE ? "
                         lstParams.Add(strSearchTerm)
                 End Select
@@ -219,7 +215,7 @@ Public Class frmList
             dataAdap = New OleDbDataAdapter(strSQL, AppSpecific.cn)
             For Each strParam As String In lstParams
                 ' OLE DB binds parameters by position, not by name. lstParams must therefore hold
-                ' one value per ? in the order they appear, which is why case 1 adds the term
+                ' one value per ? in the order they appear, which is why InTitleOrKeyWords adds the term
                 ' twice.
                 dataAdap.SelectCommand.Parameters.AddWithValue("?", strParam)
             Next
@@ -292,7 +288,7 @@ Public Class frmList
         cmdAddNewItem.Enabled = Not IsTableList
         cmdExit.Enabled = True
     End Sub
-    Private Sub SetControls2()
+    Private Sub SetSearchControls()
         lblSearchTerm.Visible = IsArticleTable
         lblIncludeRecords.Visible = IsArticleTable
         txtSearchTerm.Visible = IsArticleTable
