@@ -6,17 +6,17 @@ Public Class dtpEx
   ''' </summary>
   Public Sub New()
     Me.Format = DateTimePickerFormat.Custom
-    Me.CustomFormat = " "
+    Me.CustomFormat = DateHideFormat
   End Sub
 
   Protected Overrides Sub OnValueChanged(eventargs As EventArgs)
     MyBase.OnValueChanged(eventargs)
-    Me.CustomFormat = " MM/dd/yyy"
+    Me.CustomFormat = DateShowFormat
   End Sub
 
   Protected Overrides Sub OnMouseDown(e As System.Windows.Forms.MouseEventArgs)
     MyBase.OnMouseDown(e)
-    Me.CustomFormat = " MM/dd/yyy"
+    Me.CustomFormat = DateShowFormat
   End Sub
 
   ''' <summary>
@@ -25,7 +25,7 @@ Public Class dtpEx
   Protected Overrides Sub OnKeyDown(e As System.Windows.Forms.KeyEventArgs)
     Select Case e.KeyCode
       Case Keys.Delete
-        Me.CustomFormat = " "
+        Me.CustomFormat = DateHideFormat
     End Select
     MyBase.OnKeyDown(e)
   End Sub
