@@ -209,7 +209,7 @@ Public Class frmEdit
         ' Changes are compared against the snapshot taken by SaveValues after loading or after the
         ' last save.
         If HasChanged(pnlMain, True, True) Then
-            If MsgBox("Values have changed - OK to discard changes?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel, _
+            If MsgBox("Values have changed - OK to discard changes?", ConfirmStyle, _
                 "Warning: unsaved changes") <> MsgBoxResult.Ok Then Exit Sub
         End If
         Me.Close()
@@ -236,7 +236,7 @@ Public Class frmEdit
         ' unless OK was chosen.
         Try
             'ask user if delete is OK
-            If MsgBox(msg, MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel, "Warning: record deletion") = MsgBoxResult.Ok Then
+            If MsgBox(msg, ConfirmStyle, "Warning: record deletion") = MsgBoxResult.Ok Then
 
                 'yes:  start SQL transaction
                 trans = cn.BeginTransaction
@@ -373,7 +373,7 @@ Public Class frmEdit
     Private Sub PopulateComboBox(ctl As Control, Optional IDValue As Integer = -1)
 
         ' populates ComboBoxes with code based on the control's name
-        Dim Setting As Boolean = True
+        Dim SortByName As Boolean = True
         ' Fills a cboEx from the lookup table derived from the control's name. IDValue is kept in
         ' the list even if that entry is inactive.
         Dim cbo As cboEx
@@ -399,7 +399,7 @@ Public Class frmEdit
                     ' inactive. With the default -1 only active entries are listed, which is the
                     ' Add-mode case.
                     WhereText = "(" & LookupIDField & " = " & IDValue.ToString & ") OR (IsActive)"
-                    Setting = False
+                    SortByName = False
                 ' YardLocation has no filter, so every row is listed whether active or not.
                 Case "YardLocation"
                     WhereText = ""
@@ -407,7 +407,7 @@ Public Class frmEdit
                     WhereText = "(" & LookupIDField & " = " & IDValue.ToString & ") OR (IsActive)"
             End Select
 
-            cbo.Populate(LookupTableName, LookupIDField, LookupNameField, WhereText, Setting, False)
+            cbo.Populate(LookupTableName, LookupIDField, LookupNameField, WhereText, SortByName, False)
 
         Catch ex As Exception
             DisplayException(ex)
@@ -780,17 +780,18 @@ Public Class frmEdit
         Dim dtp As DateTimePicker
         Dim lst As ListBox
         Dim tb As TextBox
-        Dim chk As CheckBox
         Dim MinDate As Date
         Dim MaxDate As Date
-        Dim MinCurrency As Decimal
-        Dim MaxCurrency As Decimal
-        Dim MinDouble As Double
-        Dim MaxDouble As Double
-        Dim MinInt As Integer
-        Dim MaxInt As Integer
-        Dim MinSingle As Single
-        Dim MaxSingle As Single
+        Dim EnteredDate As Date
+        Dim LimitDate As Date
+        Dim LimitCurrency As Decimal
+        Dim EnteredCurrency As Decimal
+        Dim LimitDouble As Double
+        Dim EnteredDouble As Double
+        Dim LimitInt As Integer
+        Dim EnteredInt As Integer
+        Dim LimitSingle As Single
+        Dim EnteredSingle As Single
 
         Try
             ' Each field's messages are detected by comparing ErrMsg with oldMsg, so a label is
@@ -826,9 +827,9 @@ Public Class frmEdit
                         'check for required and min and max if not blank
                         CtlName = "dtp" & fl.FieldName
                         dtp = CType(pnlMain.Controls(CtlName), DateTimePicker)
-                        ' A CustomFormat of a single space is how this form recognises an empty
+                        ' A CustomFormat of DateHideFormat is how this form recognises an empty
                         ' date. Min and max limits are only checked when a date is shown.
-                        If dtp.CustomFormat = " " Then
+                        If dtp.CustomFormat = DateHideFormat Then
                             If fl.IsRequired Then
                                 AddText(ErrMsg, fl.DisplayName & " is required.")
                             End If
@@ -894,24 +895,20 @@ Public Class frmEdit
                                 Case FieldTypeEnum.TextCurrency
 
                                     'test if value is currency; if so test for min and max values if not missing
-                                    If Decimal.TryParse(tb.Text.Replace(CurrencySymbol, ""), MaxCurrency) Then
+                                    If Decimal.TryParse(tb.Text.Replace(CurrencySymbol, ""), EnteredCurrency) Then
                                         'Is currency; check min and max values; can't use "max length" test
                                         If fl.MinimumValue.Length > 0 Then
-                                            ' Here MaxCurrency holds the entered amount and
-                                            ' MinCurrency holds whichever limit is being checked.
-                                            ' The same reuse applies to the date, double, integer
-                                            ' and single cases below. A limit that does not parse
-                                            ' is ignored.
-                                            If Decimal.TryParse(fl.MinimumValue.Replace(CurrencySymbol, ""), MinCurrency) Then
-                                                If Decimal.Compare(MaxCurrency, MinCurrency) < 0 Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & FormatCurrency(MinCurrency) & ".")
+                                            ' A limit that does not parse is ignored.
+                                            If Decimal.TryParse(fl.MinimumValue.Replace(CurrencySymbol, ""), LimitCurrency) Then
+                                                If Decimal.Compare(EnteredCurrency, LimitCurrency) < 0 Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & FormatCurrency(LimitCurrency) & ".")
                                                 End If
                                             End If
                                         End If
                                         If fl.MaximumValue.Length > 0 Then
-                                            If Decimal.TryParse(fl.MaximumValue.Replace(CurrencySymbol, ""), MinCurrency) Then
-                                                If Decimal.Compare(MaxCurrency, MinCurrency) > 0 Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & FormatCurrency(MinCurrency) & ".")
+                                            If Decimal.TryParse(fl.MaximumValue.Replace(CurrencySymbol, ""), LimitCurrency) Then
+                                                If Decimal.Compare(EnteredCurrency, LimitCurrency) > 0 Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & FormatCurrency(LimitCurrency) & ".")
                                                 End If
                                             End If
                                         End If
@@ -924,18 +921,18 @@ Public Class frmEdit
                                 Case FieldTypeEnum.TextDate
 
                                     'test if value is a date; if so test for min and max values if not missing
-                                    If Date.TryParse(tb.Text, MaxDate) Then
+                                    If Date.TryParse(tb.Text, EnteredDate) Then
                                         If fl.MinimumValue.Length > 0 Then
-                                            If Date.TryParse(fl.MinimumValue, MinDate) Then
-                                                If Date.Compare(MaxDate, MinDate) < 0 Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be earlier than " & Format(MinDate, "MM/dd/yyyy") & ".")
+                                            If Date.TryParse(fl.MinimumValue, LimitDate) Then
+                                                If Date.Compare(EnteredDate, LimitDate) < 0 Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be earlier than " & Format(LimitDate, "MM/dd/yyyy") & ".")
                                                 End If
                                             End If
                                         End If
                                         If fl.MaximumValue.Length > 0 Then
-                                            If Date.TryParse(fl.MaximumValue, MinDate) Then
-                                                If Date.Compare(MaxDate, MinDate) > 0 Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be later than " & Format(MinDate, "MM/dd/yyyy") & ".")
+                                            If Date.TryParse(fl.MaximumValue, LimitDate) Then
+                                                If Date.Compare(EnteredDate, LimitDate) > 0 Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be later than " & Format(LimitDate, "MM/dd/yyyy") & ".")
                                                 End If
                                             End If
                                         End If
@@ -950,19 +947,19 @@ Public Class frmEdit
                                 Case FieldTypeEnum.TextDouble
 
                                     'test if value is separate; if so test for min and max values if not missing
-                                    If Double.TryParse(tb.Text, MaxDouble) Then
+                                    If Double.TryParse(tb.Text, EnteredDouble) Then
                                         'is Double; check min and max values
                                         If fl.MinimumValue.Length > 0 Then
-                                            If Double.TryParse(fl.MinimumValue, MinDouble) Then
-                                                If MaxDouble < MinDouble Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(MinDouble, "G") & ".")
+                                            If Double.TryParse(fl.MinimumValue, LimitDouble) Then
+                                                If EnteredDouble < LimitDouble Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(LimitDouble, "G") & ".")
                                                 End If
                                             End If
                                         End If
                                         If fl.MaximumValue.Length > 0 Then
-                                            If Double.TryParse(fl.MaximumValue, MinDouble) Then
-                                                If MaxDouble > MinDouble Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(MinDouble, "G") & ".")
+                                            If Double.TryParse(fl.MaximumValue, LimitDouble) Then
+                                                If EnteredDouble > LimitDouble Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(LimitDouble, "G") & ".")
                                                 End If
                                             End If
                                         End If
@@ -977,19 +974,19 @@ Public Class frmEdit
                                 Case FieldTypeEnum.TextInt
 
                                     'test if value is integer; if so test for min and max values if not missing
-                                    If Integer.TryParse(tb.Text, MaxInt) Then
+                                    If Integer.TryParse(tb.Text, EnteredInt) Then
                                         'is Int; check min and max values
                                         If fl.MinimumValue.Length > 0 Then
-                                            If Integer.TryParse(fl.MinimumValue, MinInt) Then
-                                                If MaxInt < MinInt Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(MinInt, "G") & ".")
+                                            If Integer.TryParse(fl.MinimumValue, LimitInt) Then
+                                                If EnteredInt < LimitInt Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(LimitInt, "G") & ".")
                                                 End If
                                             End If
                                         End If
                                         If fl.MaximumValue.Length > 0 Then
-                                            If Integer.TryParse(fl.MaximumValue, MinInt) Then
-                                                If MaxInt > MinInt Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(MinInt, "G") & ".")
+                                            If Integer.TryParse(fl.MaximumValue, LimitInt) Then
+                                                If EnteredInt > LimitInt Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(LimitInt, "G") & ".")
                                                 End If
                                             End If
                                         End If
@@ -1023,19 +1020,19 @@ Public Class frmEdit
                                     'single precision 
 
                                     'test if value is separate; if so test for min and max values if not missing
-                                    If Single.TryParse(tb.Text, MaxSingle) Then
+                                    If Single.TryParse(tb.Text, EnteredSingle) Then
                                         'is single; check min and max values
                                         If fl.MinimumValue.Length > 0 Then
-                                            If Single.TryParse(fl.MinimumValue, MinSingle) Then
-                                                If MaxSingle < MinSingle Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(MinSingle, "G") & ".")
+                                            If Single.TryParse(fl.MinimumValue, LimitSingle) Then
+                                                If EnteredSingle < LimitSingle Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be less than " & Format(LimitSingle, "G") & ".")
                                                 End If
                                             End If
                                         End If
                                         If fl.MaximumValue.Length > 0 Then
-                                            If Single.TryParse(fl.MaximumValue, MinSingle) Then
-                                                If MaxSingle > MinSingle Then
-                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(MinSingle, "G") & ".")
+                                            If Single.TryParse(fl.MaximumValue, LimitSingle) Then
+                                                If EnteredSingle > LimitSingle Then
+                                                    AddText(ErrMsg, fl.DisplayName & " may not be greater than " & Format(LimitSingle, "G") & ".")
                                                 End If
                                             End If
                                         End If
@@ -1067,10 +1064,8 @@ Public Class frmEdit
                     If Not SoldCtrl.Checked Then
                         If ControlExists(pnlMain, "dtpSoldDate") Then
                             dtp = CType(pnlMain.Controls("dtpSoldDate"), DateTimePicker)
-                            ' " MM/dd/yyy" is the exact format string set when a date default is
-                            ' applied. This check and the one in AddControlPair must keep the same
-                            ' text.
-                            If dtp.CustomFormat = " MM/dd/yyy" Then
+                            ' DateShowFormat marks a picker that shows a date.
+                            If dtp.CustomFormat = DateShowFormat Then
                                 AddText(ErrMsg, "Sold Date may not be entered unless Sold is checked.")
                             End If
                         End If
@@ -1308,7 +1303,7 @@ Public Class frmEdit
                                     chk.Checked = True
                             End Select
                         End If
-                        ctl = CType(chk, Control)
+                        ctl = chk
 
                     Case FieldTypeEnum.ComboBox
 
@@ -1323,7 +1318,7 @@ Public Class frmEdit
                                 cbo.DefaultValueKey = intValue
                             End If
                         End If
-                        ctl = CType(cbo, Control)
+                        ctl = cbo
 
                     Case FieldTypeEnum.DatePicker
 
@@ -1333,12 +1328,11 @@ Public Class frmEdit
                         If IsDefaultValue Then
                             If Date.TryParse(fl.DefaultValue, DateValue) Then
                                 dtp.Value = DateValue
-                                ' This format string marks the picker as holding a date. DataOK
-                                ' compares against the same literal, so change both together.
-                                dtp.CustomFormat = " MM/dd/yyy"
+                                ' DateShowFormat marks the picker as holding a date.
+                                dtp.CustomFormat = DateShowFormat
                             End If
                         End If
-                        ctl = CType(dtp, Control)
+                        ctl = dtp
 
                     Case FieldTypeEnum.ListBox
 
@@ -1351,7 +1345,7 @@ Public Class frmEdit
                                 ControlHandling.SetComboListBox(lst, intValue)
                             End If
                         End If
-                        ctl = CType(lst, Control)
+                        ctl = lst
 
                     Case Else   'TextBox variants
 
@@ -1383,7 +1377,7 @@ Public Class frmEdit
                         If IsDefaultValue Then
                             tb.Text = fl.DefaultValue
                         End If
-                        ctl = CType(tb, Control)
+                        ctl = tb
 
                 End Select
 
