@@ -813,14 +813,14 @@ Module AppSpecific
             For Each finf In finfs
 
                 ' Delete daily backups over n days old.
-                If (finf.Name Like "AutoBackupDaily_*.mdb") Then
+                If (finf.Name Like DailyBackupPrefix & "*.mdb") Then
                     If DateDiff(DateInterval.Day, finf.LastWriteTime, Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > DailyBackupsToKeep Then
                         My.Computer.FileSystem.DeleteFile(MakeFileSpec(BackupPath, finf.Name), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                     End If
                 End If
 
                 ' Delete monthly backups over n months old.
-                If (finf.Name Like "AutoBackupMonthly_*.mdb") Then
+                If (finf.Name Like MonthlyBackupPrefix & "*.mdb") Then
                     If DateDiff(DateInterval.Month, finf.LastWriteTime, Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > MonthlyBackupsToKeep Then
                         My.Computer.FileSystem.DeleteFile(MakeFileSpec(BackupPath, finf.Name), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                     End If

@@ -285,7 +285,7 @@ Public Class frmMain
                 .Filter = "Database files (*.mdb)|*.mdb|All files (*.*)|*.*"
                 .FilterIndex = 1
                 .RestoreDirectory = True
-                .FileName = "ManualBackup_" & AppSpecific.GetNumericDateString(Today, "") & "_" & AppSpecific.GetNumericTimeString(Today, "") & ".mdb"
+                .FileName = AppSpecific.ManualBackupPrefix & AppSpecific.GetNumericDateString(Today, "") & "_" & AppSpecific.GetNumericTimeString(Today, "") & ".mdb"
 
                 Select Case .ShowDialog
 
@@ -326,7 +326,7 @@ Public Class frmMain
                     Case DialogResult.OK
                         If MsgBox("You are about to replace your existing database with the selected backup copy." &
                                   "  This operation cannot be reversed.  OK to continue?",
-                                  MsgBoxStyle.OkCancel Or MsgBoxStyle.DefaultButton2, "Warning!") = MsgBoxResult.Ok Then
+                                  ConfirmStyle, "Warning!") = MsgBoxResult.Ok Then
                             ' The connection is closed before the live file is deleted and
                             ' replaced. DeleteFile sends the old database to the Recycle Bin. If
                             ' the copy fails, the catch runs with the connection still closed.
