@@ -364,7 +364,7 @@ Module AppSpecific
 
             ' find next comma
             NextComma = LeftOvers.IndexOf(",")
-            If NextComma = -1 Then
+            If NextComma = NotFound Then
 
                 ' If no comma, process entire text
                 TextToProcess = LeftOvers.Trim

@@ -243,10 +243,10 @@ Public Module ControlHandling
 
     If TypeOf ctl Is ComboBox Then
       Dim cbo As ComboBox = CType(ctl, ComboBox)
-      cbo.SelectedIndex = -1
+      cbo.SelectedIndex = NoSelection
     ElseIf TypeOf ctl Is ListBox Then
       Dim lbx As ListBox = CType(ctl, ListBox)
-      lbx.SelectedIndex = -1
+      lbx.SelectedIndex = NoSelection
     End If
   End Sub
   ''' <summary>
@@ -259,7 +259,7 @@ Public Module ControlHandling
 
     If TypeOf ctl Is ComboBox Then
       Dim cbo As ComboBox = CType(ctl, ComboBox)
-      If cbo.SelectedIndex = -1 Then
+      If cbo.SelectedIndex = NoSelection Then
         DRow(FieldName) = DBNull.Value
       Else
         itm = CType(cbo.SelectedItem, ComboListBoxItem)
@@ -267,7 +267,7 @@ Public Module ControlHandling
       End If
     ElseIf TypeOf ctl Is ListBox Then
       Dim lbx As ListBox = CType(ctl, ListBox)
-      If lbx.SelectedIndex = -1 Then
+      If lbx.SelectedIndex = NoSelection Then
         DRow(FieldName) = DBNull.Value
       Else
         itm = CType(lbx.SelectedItem, ComboListBoxItem)
@@ -288,7 +288,7 @@ Public Module ControlHandling
 
     If TypeOf ctl Is ComboBox Then
       Dim cbo As ComboBox = CType(ctl, ComboBox)
-      If cbo.SelectedIndex = -1 Then
+      If cbo.SelectedIndex = NoSelection Then
         Return 0
       Else
         itm = CType(cbo.SelectedItem, ComboListBoxItem)
@@ -296,7 +296,7 @@ Public Module ControlHandling
       End If
     ElseIf TypeOf ctl Is ListBox Then
       Dim lbx As ListBox = CType(ctl, ListBox)
-      If lbx.SelectedIndex = -1 Then
+      If lbx.SelectedIndex = NoSelection Then
         Return 0
       Else
         itm = CType(lbx.SelectedItem, ComboListBoxItem)
@@ -318,7 +318,7 @@ Public Module ControlHandling
 
     If TypeOf ctl Is ComboBox Then
       Dim cbo As ComboBox = CType(ctl, ComboBox)
-      If cbo.SelectedIndex = -1 Then
+      If cbo.SelectedIndex = NoSelection Then
         Return EmptyString
       Else
         Return cbo.Text
@@ -326,7 +326,7 @@ Public Module ControlHandling
 
     ElseIf TypeOf ctl Is ListBox Then
       Dim lbx As ListBox = CType(ctl, ListBox)
-      If lbx.SelectedIndex = -1 Then
+      If lbx.SelectedIndex = NoSelection Then
         Return EmptyString
       Else
         Return lbx.Text
@@ -343,7 +343,7 @@ Public Module ControlHandling
   Public Sub CheckRequiredComboListBox(ctl As Control, DisplayName As String, ByRef Message As String)
     If TypeOf ctl Is ComboBox Then
       Dim cbo As ComboBox = CType(ctl, ComboBox)
-      If cbo.SelectedIndex = -1 Then
+      If cbo.SelectedIndex = NoSelection Then
         AddText(Message, DisplayName & " is required.")
         cbo.BackColor = WarningBackColor
       Else
@@ -352,7 +352,7 @@ Public Module ControlHandling
 
     ElseIf TypeOf ctl Is ListBox Then
       Dim lbx As ListBox = CType(ctl, ListBox)
-      If lbx.SelectedIndex = -1 Then
+      If lbx.SelectedIndex = NoSelection Then
         AddText(Message, DisplayName & " is required.")
         lbx.BackColor = WarningBackColor
       Else

@@ -59,7 +59,7 @@ Public Class cboEx
   Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
     Select Case e.KeyCode
       Case Keys.Delete
-        If DeleteKeyEnabled Then SelectedIndex = -1
+        If DeleteKeyEnabled Then SelectedIndex = NoSelection
       Case Keys.Insert
         If InsertKeyEnabled And DefaultValueKey > -1 Then ControlHandling.SetComboListBox(Me, DefaultValueKey)
     End Select

@@ -145,7 +145,7 @@ Public Class frmCustomizeEdit
                 cm.CommandText = sqlCmd & "IsRequired = " & CStr(chkIsRequired.Checked) & WhereClause
                 cm.ExecuteNonQuery()
                 If Me.FieldTypeId = FieldTypeEnum.ComboBox Then
-                    If cboDefaultValue.SelectedIndex > -1 Then
+                    If cboDefaultValue.SelectedIndex > NoSelection Then
                         cm.CommandText = sqlCmd & "DefaultValue = ?" & WhereClause
                         cm.Parameters.AddWithValue("@DefaultValue", CStr(GetComboListBoxItemValue(cboDefaultValue)))
                     Else
@@ -226,7 +226,7 @@ Public Class frmCustomizeEdit
                 Case Is < 1, Is > 50
                     AddText(ErrorString, "Display Name must be between 1 and " & (50).ToString & " characters.")
             End Select
-            If .IndexOf("'") > -1 Then
+            If .IndexOf("'") > NotFound Then
                 AddText(ErrorString, "Display Name may not contain an apostrophe.")
             End If
         End With
@@ -238,7 +238,7 @@ Public Class frmCustomizeEdit
         If Me.FieldTypeId <> FieldTypeEnum.TextMultiLine And Me.FieldTypeId <> FieldTypeEnum.TextSingleLine Then
             Me.txtDefaultValue.Text = Me.txtDefaultValue.Text.Trim
         End If
-        If Me.txtDefaultValue.Text.IndexOf("'") > -1 Then
+        If Me.txtDefaultValue.Text.IndexOf("'") > NotFound Then
             AddText(ErrorString, "Default Value may not contain an apostrophe.")
         End If
         With txtDefaultValue.Text

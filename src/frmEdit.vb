@@ -306,7 +306,7 @@ Public Class frmEdit
             Dim s2 As Integer = msg1.IndexOf("includes related record")
             ' Both fragments must appear, and in this order, for the engine's own message to be
             ' shown. Any other failure goes to DisplayException.
-            If s1 > -1 And s2 > s1 Then
+            If s1 > NotFound And s2 > s1 Then
                 'cannot delete because table includes individual, related records
                 MsgBox(ex.Message)
             Else
@@ -737,7 +737,7 @@ Public Class frmEdit
             ' A duplicate key is recognised only by matching the database engine's English message
             ' text, after lowercasing both sides. A change in that wording falls through to
             ' DisplayException.
-            If msg1.IndexOf(msg) > -1 Then
+            If msg1.IndexOf(msg) > NotFound Then
                 Select Case TableName
                     Case "Color", "CouplerType", "DCCStatus", "Manufacturer", "MonthText", "Packaging",
                             "Publication", "ReportingMark", "Scale", "RollingStockType", "YardLocation", "SwitchList"
@@ -817,8 +817,7 @@ Public Class frmEdit
                         'check for required
                         CtlName = "cbo" & fl.FieldName
                         cbo = CType(pnlMain.Controls(CtlName), cboEx)
-                        ' A SelectedIndex of -1 means nothing was chosen.
-                        If fl.IsRequired And cbo.SelectedIndex = -1 Then
+                        If fl.IsRequired And cbo.SelectedIndex = NoSelection Then
                             AddText(ErrMsg, fl.DisplayName & " is required.")
                         End If
 
@@ -851,7 +850,7 @@ Public Class frmEdit
                         'check for required
                         CtlName = "lst" & fl.FieldName
                         lst = CType(pnlMain.Controls(CtlName), ListBox)
-                        If fl.IsRequired And lst.SelectedIndex = -1 Then
+                        If fl.IsRequired And lst.SelectedIndex = NoSelection Then
                             AddText(ErrMsg, fl.DisplayName & " is required.")
                         End If
 

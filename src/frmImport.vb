@@ -25,7 +25,7 @@ Public Class frmImport
 
 	Private ReadOnly Property WorksheetSelected As Boolean
 		Get
-			Return cboWorksheet.SelectedIndex > -1
+			Return cboWorksheet.SelectedIndex > NoSelection
 		End Get
 	End Property
 
@@ -59,7 +59,7 @@ Public Class frmImport
 
 		' Text files are loaded when they are chosen; the placeholder selection made then also
 		' raises this event, and for .csv or .psv it does nothing.
-		If cboWorksheet.SelectedIndex > -1 Then
+		If cboWorksheet.SelectedIndex > NoSelection Then
 			Dim FileExt As String = Miscellaneous.GetFileNameExtension(lblImportFileSpec.Text).ToLower
 			Select Case FileExt
 				Case "xls", "xlsx"
@@ -209,7 +209,7 @@ Public Class frmImport
 								Dim ReportingMarkKey As Integer = -1
 								' This list has no "Do not import" entry, so index 0 is already
 								' column 1 and any selection counts.
-								If cboReportingMark.SelectedIndex > -1 Then
+								If cboReportingMark.SelectedIndex > NoSelection Then
 									ErrString = ""
 									If Not LookupItemProcessedOK("ReportingMark", GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboReportingMark)), ReportingMarkKey, cn, trn, ErrString) Then Throw New Exception(ErrString)
 								End If
@@ -220,7 +220,7 @@ Public Class frmImport
 
 								' Handle Rolling Stock Type
 								Dim RollingStockTypeKey As Integer = -1
-								If cboRollingStockType.SelectedIndex > -1 Then
+								If cboRollingStockType.SelectedIndex > NoSelection Then
 									ErrString = ""
 									If Not LookupItemProcessedOK("RollingStockType", GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboRollingStockType)), RollingStockTypeKey, cn, trn, ErrString) Then Throw New Exception(ErrString)
 								End If
@@ -383,7 +383,7 @@ Public Class frmImport
 		Catch ex As Exception
 			' A duplicate-key failure leaves ErrorMsg empty and ItemKey unchanged, so the row is
 			' still imported, with NULL for that field.
-			If ex.Message.IndexOf("duplicate values in the index, primary key, or relationship.") > -1 Then
+			If ex.Message.IndexOf("duplicate values in the index, primary key, or relationship.") > NotFound Then
 				' ignore this error
 			Else
 				ErrorMsg = ex.Message
@@ -601,7 +601,7 @@ Public Class frmImport
 							Dim cbo As ComboBox = DirectCast(ctl, ComboBox)
 							' Choosing "~ Do not import" counts as a selection; only -1 (nothing
 							' chosen) is flagged.
-							If cbo.SelectedIndex = -1 Then
+							If cbo.SelectedIndex = NoSelection Then
 								' Relies on every cboX having a label named lblX; renaming either
 								' control breaks this lookup.
 								Dim lbl As Label = DirectCast(Me.Controls(cbo.Name.Replace("cbo", "lbl")), Label)
@@ -661,7 +661,7 @@ Public Class frmImport
 							'ignore it;
 						Case Else
 							cbo = DirectCast(ctl, ComboBox)
-							If cbo.SelectedIndex > -1 Then
+							If cbo.SelectedIndex > NoSelection Then
 								Dim li As ComboListBoxItem = DirectCast(cbo.SelectedItem, ComboListBoxItem)
 								' ItemValue 0 is "~ Do not import", which may be chosen for
 								' several fields without conflict.
@@ -735,7 +735,7 @@ Public Class frmImport
 		Try
 			cbo.Items.Clear()
 			' Reporting Mark and Rolling Stock Type get no "Do not import" entry, which is why the
-			' import checks SelectedIndex > -1 for them and > 0 for the rest.
+			' import checks SelectedIndex > NoSelection for them and > 0 for the rest.
 			If cbo.Name <> "cboReportingMark" And cbo.Name <> "cboRollingStockType" Then
 				Dim Item As New ComboListBoxItem
 				Item.ItemValue = 0
