@@ -234,7 +234,7 @@ Public Class frmImport
 
 								' Handle Notes
 								Dim Notes As String = ""
-								If cboNotes.SelectedIndex > 0 Then Notes = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboNotes)), 255)
+								If cboNotes.SelectedIndex > 0 Then Notes = Strings.Left(GetValue(RowIndex, ControlHandling.GetComboListBoxItemValue(cboNotes)), MaximumTextLength)
 
 								' Have all the values, add the record
 								cmd.CommandText = "INSERT INTO RollingStock (ManufacturerID, ManufacturerStockNumber, ReportingMarkID, RoadNumber, RollingStockTypeID, ScaleID, Notes) VALUES (?, ?, ?, ?, ?, ?, ?)"
@@ -311,7 +311,7 @@ Public Class frmImport
 
 		Dim MyReturnValue As Boolean = True
 
-		Dim ItemText As String = Strings.Left(RawItemText.Trim, 50)
+		Dim ItemText As String = Strings.Left(RawItemText.Trim, MaximumLookupNameLength)
 
 		Try
 			If ItemText.Length > 0 Then
@@ -649,7 +649,7 @@ Public Class frmImport
 			Dim x As Integer
 			Dim lbl1 As Label
 			Dim lbl2 As Label
-			Dim downum As Integer
+			Dim y As Integer
 			' Slot 0 of cbos stays unused; mapped combo boxes are stored in slots 1 to index.
 			Dim cbos(-1) As ComboBox
 			index = 0
@@ -677,14 +677,14 @@ Public Class frmImport
 
 			' Compares each pair once; with 3 mapped fields it checks (1,2), (1,3) and (2,3).
 			For x = 1 To index - 1
-				For downum = x + 1 To index
+				For y = x + 1 To index
 					Dim li As ComboListBoxItem = DirectCast(cbos(x).SelectedItem, ComboListBoxItem)
 					Dim val1 As Integer = li.ItemValue
-					li = DirectCast(cbos(downum).SelectedItem, ComboListBoxItem)
+					li = DirectCast(cbos(y).SelectedItem, ComboListBoxItem)
 					Dim val2 As Integer = li.ItemValue
 					If val1 = val2 Then
 						lbl1 = DirectCast(Controls(cbos(x).Name.Replace("cbo", "lbl")), Label)
-						lbl2 = DirectCast(Controls(cbos(downum).Name.Replace("cbo", "lbl")), Label)
+						lbl2 = DirectCast(Controls(cbos(y).Name.Replace("cbo", "lbl")), Label)
 						lbl1.BackColor = WarningBackColor : lbl2.BackColor = WarningBackColor
 						AddText(Msg, lbl1.Text.Replace(":", "") & " may not be the same as " & lbl2.Text.Replace(":", "") & ".")
 					End If
