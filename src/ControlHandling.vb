@@ -535,9 +535,9 @@ Public Module ControlHandling
     Dim CurrentMessage As String = Message
     Dim InputText As String = txt.Text.Trim      ' Don't penalize for leading/trailing spaces
     Dim Length As Integer = InputText.Length
-    Dim itextBad As Boolean = (Length = 0)       ' Start by assuming that zero-length string is a valid entry
+    Dim IsTextBad As Boolean = (Length = 0)      ' Start by assuming that zero-length string is a valid entry
 
-    If itextBad Then
+    If IsTextBad Then
       If IsRequired Then
         ' Message if we've encountered a zero-length string for a required text box.
         AddText(Message, DisplayName & " is required.")
@@ -546,8 +546,8 @@ Public Module ControlHandling
       ' Zero-length, but not required, text is assumed valid.
 
       ' If supplied string is longer than required maximum, complain; a MaxLength of 0 sets none
-      itextBad = (MaxLength > 0 And Length > MaxLength)
-      If itextBad Then
+      IsTextBad = (MaxLength > 0 And Length > MaxLength)
+      If IsTextBad Then
         AddText(Message, DisplayName & " may not exceed " & MaxLength.ToString & " characters.")
       End If
     End If
@@ -584,7 +584,7 @@ Public Module ControlHandling
     ' in the requested DataTable Row.
 
     DRow(FieldName) = IIf(dtp.CustomFormat = DateHideFormat, DBNull.Value,
-                        CType(dtp.Value.Date, Date))
+                        dtp.Value.Date)
   End Sub
 
   ''' <summary>

@@ -229,10 +229,10 @@ Public Class clsAppData
 	Private Function CreateDisplayName(ByVal FieldName As String, ByVal FieldTypeID As Integer) As String
 		CreateDisplayName = AppSpecific.AddDisplaySpaces(FieldName)
 
-		' For field types 1 and 2 the text is kept. For all others every "ID" is removed, not only
-		' a trailing one, and the result is trimmed.
+		' For SysID and SysText fields the text is kept. For all others every "ID" is removed, not
+		' only a trailing one, and the result is trimmed.
 		Select Case FieldTypeID
-			Case 1, 2
+			Case AppSpecific.FieldTypeEnum.SysID, AppSpecific.FieldTypeEnum.SysText
 			Case Else
 				CreateDisplayName = CreateDisplayName.Replace("ID", "").Trim
 		End Select

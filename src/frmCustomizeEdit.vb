@@ -223,8 +223,8 @@ Public Class frmCustomizeEdit
         txtDisplayName.Text = Me.txtDisplayName.Text.Trim
         With txtDisplayName.Text
             Select Case .Length
-                Case Is < 1, Is > 50
-                    AddText(ErrorString, "Display Name must be between 1 and " & (50).ToString & " characters.")
+                Case Is < 1, Is > MaxTextBoxLength
+                    AddText(ErrorString, "Display Name must be between 1 and " & MaxTextBoxLength.ToString & " characters.")
             End Select
             If .IndexOf("'") > NotFound Then
                 AddText(ErrorString, "Display Name may not contain an apostrophe.")
