@@ -429,7 +429,7 @@ Public Class frmEdit
         Dim KeyField As String
         Dim i As Integer
         Dim itm As ComboListBoxItem
-        Dim idx As Integer
+        Dim SelectedItemKey As Integer
 
         Try
 
@@ -438,9 +438,9 @@ Public Class frmEdit
                 'save list box's selected item's value if we're refreshing the
                 'list due to return from a child call
                 If lstSub.SelectedItems.Count > 0 Then
-                    idx = ControlHandling.GetComboListBoxItemValue(lstSub)
+                    SelectedItemKey = ControlHandling.GetComboListBoxItemValue(lstSub)
                 Else
-                    idx = -1
+                    SelectedItemKey = -1
                 End If
 
                 'set up SQL statement for which table to use to populate the list
@@ -494,11 +494,11 @@ Public Class frmEdit
                 If NewSubItemKey = -1 Then
                     ' A newly added child (NewSubItemKey) takes precedence over the previous
                     ' selection. With neither, the list is left unselected.
-                    If idx = -1 Then
+                    If SelectedItemKey = -1 Then
                         'no action required
                     Else
                         'scroll list 
-                        ControlHandling.SetComboListBox(lstSub, idx)
+                        ControlHandling.SetComboListBox(lstSub, SelectedItemKey)
                         'set list's top displayed to selected item if one is selected
                         If lstSub.SelectedIndices.Count > 0 Then
                             ' The selected item is scrolled to the top of the visible area so it
